@@ -1,0 +1,354 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmHistoryTerminal
+  Inherits System.Windows.Forms.Form
+
+  'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
+  <System.Diagnostics.DebuggerNonUserCode()> _
+  Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+    Try
+      If disposing AndAlso components IsNot Nothing Then
+        components.Dispose()
+      End If
+    Finally
+      MyBase.Dispose(disposing)
+    End Try
+  End Sub
+
+  'Windows フォーム デザイナーで必要です。
+  Private components As System.ComponentModel.IContainer
+
+  'メモ: 以下のプロシージャは Windows フォーム デザイナーで必要です。
+  'Windows フォーム デザイナーを使用して変更できます。  
+  'コード エディターを使って変更しないでください。
+  <System.Diagnostics.DebuggerStepThrough()> _
+  Private Sub InitializeComponent()
+    Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmHistoryTerminal))
+    Me.tspbInfo = New System.Windows.Forms.ToolStripProgressBar()
+    Me.tsslblInfo = New System.Windows.Forms.ToolStripStatusLabel()
+    Me.ssStatus = New System.Windows.Forms.StatusStrip()
+    Me.pnlView = New System.Windows.Forms.Panel()
+    Me.tcView = New System.Windows.Forms.TabControl()
+    Me.tpSearch = New System.Windows.Forms.TabPage()
+    Me.pnlClear = New System.Windows.Forms.Panel()
+    Me.btnClear = New System.Windows.Forms.Button()
+    Me.txtSearchGoodsCD = New System.Windows.Forms.TextBox()
+    Me.lblSearchGoodsCD = New System.Windows.Forms.Label()
+    Me.txtSearchUserCD = New System.Windows.Forms.TextBox()
+    Me.lblSearchUserCD = New System.Windows.Forms.Label()
+    Me.txtSearchTaskCD = New System.Windows.Forms.TextBox()
+    Me.lblSearchTaskCD = New System.Windows.Forms.Label()
+    Me.tpOther = New System.Windows.Forms.TabPage()
+    Me.btnExport = New System.Windows.Forms.Button()
+    Me.btnPrint = New System.Windows.Forms.Button()
+    Me.btnPreview = New System.Windows.Forms.Button()
+    Me.pnlFinishCheck = New System.Windows.Forms.Panel()
+    Me.lblFinishCheck = New System.Windows.Forms.Label()
+    Me.cbFinishCheck = New System.Windows.Forms.ComboBox()
+    Me.pnlExit = New System.Windows.Forms.Panel()
+    Me.btnTerminalImport = New System.Windows.Forms.Button()
+    Me.btnExit = New System.Windows.Forms.Button()
+    Me.dgvView = New 在庫マネージャー.DataGridViewEX()
+    Me.ssStatus.SuspendLayout()
+    Me.pnlView.SuspendLayout()
+    Me.tcView.SuspendLayout()
+    Me.tpSearch.SuspendLayout()
+    Me.pnlClear.SuspendLayout()
+    Me.tpOther.SuspendLayout()
+    Me.pnlFinishCheck.SuspendLayout()
+    Me.pnlExit.SuspendLayout()
+    CType(Me.dgvView, System.ComponentModel.ISupportInitialize).BeginInit()
+    Me.SuspendLayout()
+    '
+    'tspbInfo
+    '
+    Me.tspbInfo.Name = "tspbInfo"
+    Me.tspbInfo.Size = New System.Drawing.Size(100, 16)
+    '
+    'tsslblInfo
+    '
+    Me.tsslblInfo.Name = "tsslblInfo"
+    Me.tsslblInfo.Size = New System.Drawing.Size(0, 17)
+    '
+    'ssStatus
+    '
+    Me.ssStatus.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tspbInfo, Me.tsslblInfo})
+    Me.ssStatus.Location = New System.Drawing.Point(0, 405)
+    Me.ssStatus.Name = "ssStatus"
+    Me.ssStatus.Size = New System.Drawing.Size(592, 22)
+    Me.ssStatus.TabIndex = 21
+    Me.ssStatus.Text = "StatusStrip1"
+    '
+    'pnlView
+    '
+    Me.pnlView.Controls.Add(Me.tcView)
+    Me.pnlView.Controls.Add(Me.pnlFinishCheck)
+    Me.pnlView.Controls.Add(Me.pnlExit)
+    Me.pnlView.Dock = System.Windows.Forms.DockStyle.Left
+    Me.pnlView.Location = New System.Drawing.Point(0, 0)
+    Me.pnlView.Name = "pnlView"
+    Me.pnlView.Padding = New System.Windows.Forms.Padding(16, 16, 16, 0)
+    Me.pnlView.Size = New System.Drawing.Size(208, 405)
+    Me.pnlView.TabIndex = 1
+    '
+    'tcView
+    '
+    Me.tcView.Controls.Add(Me.tpSearch)
+    Me.tcView.Controls.Add(Me.tpOther)
+    Me.tcView.Dock = System.Windows.Forms.DockStyle.Fill
+    Me.tcView.Location = New System.Drawing.Point(16, 80)
+    Me.tcView.Name = "tcView"
+    Me.tcView.SelectedIndex = 0
+    Me.tcView.Size = New System.Drawing.Size(176, 232)
+    Me.tcView.TabIndex = 5
+    '
+    'tpSearch
+    '
+    Me.tpSearch.Controls.Add(Me.pnlClear)
+    Me.tpSearch.Controls.Add(Me.txtSearchGoodsCD)
+    Me.tpSearch.Controls.Add(Me.lblSearchGoodsCD)
+    Me.tpSearch.Controls.Add(Me.txtSearchUserCD)
+    Me.tpSearch.Controls.Add(Me.lblSearchUserCD)
+    Me.tpSearch.Controls.Add(Me.txtSearchTaskCD)
+    Me.tpSearch.Controls.Add(Me.lblSearchTaskCD)
+    Me.tpSearch.Location = New System.Drawing.Point(4, 21)
+    Me.tpSearch.Name = "tpSearch"
+    Me.tpSearch.Size = New System.Drawing.Size(168, 207)
+    Me.tpSearch.TabIndex = 0
+    Me.tpSearch.Text = "検索"
+    Me.tpSearch.UseVisualStyleBackColor = True
+    '
+    'pnlClear
+    '
+    Me.pnlClear.Controls.Add(Me.btnClear)
+    Me.pnlClear.Dock = System.Windows.Forms.DockStyle.Bottom
+    Me.pnlClear.Location = New System.Drawing.Point(0, 154)
+    Me.pnlClear.Name = "pnlClear"
+    Me.pnlClear.Size = New System.Drawing.Size(168, 53)
+    Me.pnlClear.TabIndex = 12
+    '
+    'btnClear
+    '
+    Me.btnClear.Location = New System.Drawing.Point(8, 16)
+    Me.btnClear.Name = "btnClear"
+    Me.btnClear.Size = New System.Drawing.Size(152, 24)
+    Me.btnClear.TabIndex = 13
+    Me.btnClear.Text = "検索条件のクリア(&C)"
+    Me.btnClear.UseVisualStyleBackColor = True
+    '
+    'txtSearchGoodsCD
+    '
+    Me.txtSearchGoodsCD.Location = New System.Drawing.Point(8, 112)
+    Me.txtSearchGoodsCD.Name = "txtSearchGoodsCD"
+    Me.txtSearchGoodsCD.Size = New System.Drawing.Size(152, 19)
+    Me.txtSearchGoodsCD.TabIndex = 11
+    '
+    'lblSearchGoodsCD
+    '
+    Me.lblSearchGoodsCD.AutoSize = True
+    Me.lblSearchGoodsCD.Location = New System.Drawing.Point(8, 96)
+    Me.lblSearchGoodsCD.Name = "lblSearchGoodsCD"
+    Me.lblSearchGoodsCD.Size = New System.Drawing.Size(45, 12)
+    Me.lblSearchGoodsCD.TabIndex = 10
+    Me.lblSearchGoodsCD.Text = "商品CD"
+    '
+    'txtSearchUserCD
+    '
+    Me.txtSearchUserCD.Location = New System.Drawing.Point(8, 72)
+    Me.txtSearchUserCD.Name = "txtSearchUserCD"
+    Me.txtSearchUserCD.Size = New System.Drawing.Size(152, 19)
+    Me.txtSearchUserCD.TabIndex = 9
+    '
+    'lblSearchUserCD
+    '
+    Me.lblSearchUserCD.AutoSize = True
+    Me.lblSearchUserCD.Location = New System.Drawing.Point(8, 56)
+    Me.lblSearchUserCD.Name = "lblSearchUserCD"
+    Me.lblSearchUserCD.Size = New System.Drawing.Size(57, 12)
+    Me.lblSearchUserCD.TabIndex = 8
+    Me.lblSearchUserCD.Text = "作業者CD"
+    '
+    'txtSearchTaskCD
+    '
+    Me.txtSearchTaskCD.Location = New System.Drawing.Point(8, 32)
+    Me.txtSearchTaskCD.Name = "txtSearchTaskCD"
+    Me.txtSearchTaskCD.Size = New System.Drawing.Size(152, 19)
+    Me.txtSearchTaskCD.TabIndex = 7
+    '
+    'lblSearchTaskCD
+    '
+    Me.lblSearchTaskCD.AutoSize = True
+    Me.lblSearchTaskCD.Location = New System.Drawing.Point(8, 16)
+    Me.lblSearchTaskCD.Name = "lblSearchTaskCD"
+    Me.lblSearchTaskCD.Size = New System.Drawing.Size(45, 12)
+    Me.lblSearchTaskCD.TabIndex = 6
+    Me.lblSearchTaskCD.Text = "作業CD"
+    '
+    'tpOther
+    '
+    Me.tpOther.Controls.Add(Me.btnExport)
+    Me.tpOther.Controls.Add(Me.btnPrint)
+    Me.tpOther.Controls.Add(Me.btnPreview)
+    Me.tpOther.Location = New System.Drawing.Point(4, 21)
+    Me.tpOther.Name = "tpOther"
+    Me.tpOther.Size = New System.Drawing.Size(168, 207)
+    Me.tpOther.TabIndex = 2
+    Me.tpOther.Text = "その他"
+    Me.tpOther.UseVisualStyleBackColor = True
+    '
+    'btnExport
+    '
+    Me.btnExport.Location = New System.Drawing.Point(8, 16)
+    Me.btnExport.Name = "btnExport"
+    Me.btnExport.Size = New System.Drawing.Size(152, 24)
+    Me.btnExport.TabIndex = 14
+    Me.btnExport.Text = "エクスポート(&E)"
+    Me.btnExport.UseVisualStyleBackColor = True
+    '
+    'btnPrint
+    '
+    Me.btnPrint.Location = New System.Drawing.Point(8, 96)
+    Me.btnPrint.Name = "btnPrint"
+    Me.btnPrint.Size = New System.Drawing.Size(152, 24)
+    Me.btnPrint.TabIndex = 16
+    Me.btnPrint.Text = "印刷(&P)"
+    Me.btnPrint.UseVisualStyleBackColor = True
+    '
+    'btnPreview
+    '
+    Me.btnPreview.Location = New System.Drawing.Point(8, 64)
+    Me.btnPreview.Name = "btnPreview"
+    Me.btnPreview.Size = New System.Drawing.Size(152, 24)
+    Me.btnPreview.TabIndex = 15
+    Me.btnPreview.Text = "印刷プレビュー(&V)"
+    Me.btnPreview.UseVisualStyleBackColor = True
+    '
+    'pnlFinishCheck
+    '
+    Me.pnlFinishCheck.Controls.Add(Me.lblFinishCheck)
+    Me.pnlFinishCheck.Controls.Add(Me.cbFinishCheck)
+    Me.pnlFinishCheck.Dock = System.Windows.Forms.DockStyle.Top
+    Me.pnlFinishCheck.Location = New System.Drawing.Point(16, 16)
+    Me.pnlFinishCheck.Name = "pnlFinishCheck"
+    Me.pnlFinishCheck.Size = New System.Drawing.Size(176, 64)
+    Me.pnlFinishCheck.TabIndex = 2
+    '
+    'lblFinishCheck
+    '
+    Me.lblFinishCheck.AutoSize = True
+    Me.lblFinishCheck.Location = New System.Drawing.Point(0, 8)
+    Me.lblFinishCheck.Name = "lblFinishCheck"
+    Me.lblFinishCheck.Size = New System.Drawing.Size(77, 12)
+    Me.lblFinishCheck.TabIndex = 3
+    Me.lblFinishCheck.Text = "作業完了状態"
+    '
+    'cbFinishCheck
+    '
+    Me.cbFinishCheck.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+    Me.cbFinishCheck.FormattingEnabled = True
+    Me.cbFinishCheck.Location = New System.Drawing.Point(0, 24)
+    Me.cbFinishCheck.Name = "cbFinishCheck"
+    Me.cbFinishCheck.Size = New System.Drawing.Size(176, 20)
+    Me.cbFinishCheck.TabIndex = 4
+    '
+    'pnlExit
+    '
+    Me.pnlExit.Controls.Add(Me.btnTerminalImport)
+    Me.pnlExit.Controls.Add(Me.btnExit)
+    Me.pnlExit.Dock = System.Windows.Forms.DockStyle.Bottom
+    Me.pnlExit.Location = New System.Drawing.Point(16, 312)
+    Me.pnlExit.Name = "pnlExit"
+    Me.pnlExit.Size = New System.Drawing.Size(176, 93)
+    Me.pnlExit.TabIndex = 17
+    '
+    'btnTerminalImport
+    '
+    Me.btnTerminalImport.Location = New System.Drawing.Point(0, 16)
+    Me.btnTerminalImport.Name = "btnTerminalImport"
+    Me.btnTerminalImport.Size = New System.Drawing.Size(176, 25)
+    Me.btnTerminalImport.TabIndex = 18
+    Me.btnTerminalImport.Text = "選択した項目を端末処理(&T)"
+    Me.btnTerminalImport.UseVisualStyleBackColor = True
+    '
+    'btnExit
+    '
+    Me.btnExit.Location = New System.Drawing.Point(0, 56)
+    Me.btnExit.Name = "btnExit"
+    Me.btnExit.Size = New System.Drawing.Size(176, 25)
+    Me.btnExit.TabIndex = 19
+    Me.btnExit.Text = "終了(&X)"
+    Me.btnExit.UseVisualStyleBackColor = True
+    '
+    'dgvView
+    '
+    Me.dgvView.AllowUserToAddRows = False
+    Me.dgvView.AllowUserToDeleteRows = False
+    Me.dgvView.AllowUserToResizeRows = False
+    Me.dgvView.ClipboardCopyMode = System.Windows.Forms.DataGridViewClipboardCopyMode.EnableWithoutHeaderText
+    Me.dgvView.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.DisableResizing
+    Me.dgvView.Dock = System.Windows.Forms.DockStyle.Fill
+    Me.dgvView.Location = New System.Drawing.Point(208, 0)
+    Me.dgvView.MultiSelect = False
+    Me.dgvView.Name = "dgvView"
+    Me.dgvView.ReadOnly = True
+    Me.dgvView.RowHeadersWidthSizeMode = System.Windows.Forms.DataGridViewRowHeadersWidthSizeMode.DisableResizing
+    Me.dgvView.RowTemplate.Height = 21
+    Me.dgvView.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+    Me.dgvView.ShowCellToolTips = False
+    Me.dgvView.ShowEditingIcon = False
+    Me.dgvView.Size = New System.Drawing.Size(384, 405)
+    Me.dgvView.TabIndex = 20
+    '
+    'frmHistoryTerminal
+    '
+    Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
+    Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+    Me.ClientSize = New System.Drawing.Size(592, 427)
+    Me.Controls.Add(Me.dgvView)
+    Me.Controls.Add(Me.pnlView)
+    Me.Controls.Add(Me.ssStatus)
+    Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+    Me.Name = "frmHistoryTerminal"
+    Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
+    Me.ssStatus.ResumeLayout(False)
+    Me.ssStatus.PerformLayout()
+    Me.pnlView.ResumeLayout(False)
+    Me.tcView.ResumeLayout(False)
+    Me.tpSearch.ResumeLayout(False)
+    Me.tpSearch.PerformLayout()
+    Me.pnlClear.ResumeLayout(False)
+    Me.tpOther.ResumeLayout(False)
+    Me.pnlFinishCheck.ResumeLayout(False)
+    Me.pnlFinishCheck.PerformLayout()
+    Me.pnlExit.ResumeLayout(False)
+    CType(Me.dgvView, System.ComponentModel.ISupportInitialize).EndInit()
+    Me.ResumeLayout(False)
+    Me.PerformLayout()
+
+  End Sub
+  Friend WithEvents tspbInfo As System.Windows.Forms.ToolStripProgressBar
+  Friend WithEvents tsslblInfo As System.Windows.Forms.ToolStripStatusLabel
+  Friend WithEvents ssStatus As System.Windows.Forms.StatusStrip
+  Friend WithEvents pnlView As System.Windows.Forms.Panel
+  Friend WithEvents pnlExit As System.Windows.Forms.Panel
+  Friend WithEvents btnExit As System.Windows.Forms.Button
+  Friend WithEvents dgvView As DataGridViewEX
+  Friend WithEvents pnlFinishCheck As System.Windows.Forms.Panel
+  Friend WithEvents tcView As System.Windows.Forms.TabControl
+  Friend WithEvents tpSearch As System.Windows.Forms.TabPage
+  Friend WithEvents txtSearchGoodsCD As System.Windows.Forms.TextBox
+  Friend WithEvents lblSearchGoodsCD As System.Windows.Forms.Label
+  Friend WithEvents txtSearchUserCD As System.Windows.Forms.TextBox
+  Friend WithEvents lblSearchUserCD As System.Windows.Forms.Label
+  Friend WithEvents txtSearchTaskCD As System.Windows.Forms.TextBox
+  Friend WithEvents lblSearchTaskCD As System.Windows.Forms.Label
+  Friend WithEvents tpOther As System.Windows.Forms.TabPage
+  Friend WithEvents btnExport As System.Windows.Forms.Button
+  Friend WithEvents btnPrint As System.Windows.Forms.Button
+  Friend WithEvents btnPreview As System.Windows.Forms.Button
+  Friend WithEvents cbFinishCheck As System.Windows.Forms.ComboBox
+  Friend WithEvents btnTerminalImport As System.Windows.Forms.Button
+  Friend WithEvents lblFinishCheck As System.Windows.Forms.Label
+  Friend WithEvents pnlClear As System.Windows.Forms.Panel
+  Friend WithEvents btnClear As System.Windows.Forms.Button
+
+End Class

@@ -1,0 +1,511 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmInfoGoods
+    Inherits System.Windows.Forms.Form
+
+    'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Windows フォーム デザイナーで必要です。
+    Private components As System.ComponentModel.IContainer
+
+    ' メモ: 以下のプロシージャは Windows フォーム デザイナーで必要です。
+    ' Windows フォーム デザイナーを使用して変更できます。  
+    ' コード エディターを使って変更しないでください。
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmInfoGoods))
+        Me.ssStatus = New System.Windows.Forms.StatusStrip
+        Me.tspbInfo = New System.Windows.Forms.ToolStripProgressBar
+        Me.tsslblInfo = New System.Windows.Forms.ToolStripStatusLabel
+        Me.pnlView = New System.Windows.Forms.Panel
+        Me.tcView = New System.Windows.Forms.TabControl
+        Me.tpSearch = New System.Windows.Forms.TabPage
+        Me.pnlClear = New System.Windows.Forms.Panel
+        Me.btnClear = New System.Windows.Forms.Button
+        Me.txtSearchGoodsName = New System.Windows.Forms.TextBox
+        Me.lblSearchGoodsName = New System.Windows.Forms.Label
+        Me.txtSearchGoodsCD = New System.Windows.Forms.TextBox
+        Me.lblSearchGoodsCD = New System.Windows.Forms.Label
+        Me.txtSearchManegerCD = New System.Windows.Forms.TextBox
+        Me.lblSearchManegerCD = New System.Windows.Forms.Label
+        Me.tpEdit = New System.Windows.Forms.TabPage
+        Me.pnlNew = New System.Windows.Forms.Panel
+        Me.btnNew = New System.Windows.Forms.Button
+        Me.txtEditVolume = New System.Windows.Forms.TextBox
+        Me.lblEditVolume = New System.Windows.Forms.Label
+        Me.txtEditWeight = New System.Windows.Forms.TextBox
+        Me.lblEditWeight = New System.Windows.Forms.Label
+        Me.txtEditGoodsName = New System.Windows.Forms.TextBox
+        Me.lblEditGoodsName = New System.Windows.Forms.Label
+        Me.txtEditGoodsCD = New System.Windows.Forms.TextBox
+        Me.lblEditGoodsCD = New System.Windows.Forms.Label
+        Me.txtEditManegerCD = New System.Windows.Forms.TextBox
+        Me.lblEditMangerCD = New System.Windows.Forms.Label
+        Me.tpOther = New System.Windows.Forms.TabPage
+        Me.btnPrint = New System.Windows.Forms.Button
+        Me.btnPreview = New System.Windows.Forms.Button
+        Me.btnExport = New System.Windows.Forms.Button
+        Me.btnImport = New System.Windows.Forms.Button
+        Me.pnlOwner = New System.Windows.Forms.Panel
+        Me.txtOwnerCD = New System.Windows.Forms.TextBox
+        Me.lblOwner = New System.Windows.Forms.Label
+        Me.cbOwnerName = New System.Windows.Forms.ComboBox
+        Me.pnlExit = New System.Windows.Forms.Panel
+        Me.btnExit = New System.Windows.Forms.Button
+        Me.dgvView = New 在庫マネージャー.DataGridViewEX
+        Me.ssStatus.SuspendLayout()
+        Me.pnlView.SuspendLayout()
+        Me.tcView.SuspendLayout()
+        Me.tpSearch.SuspendLayout()
+        Me.pnlClear.SuspendLayout()
+        Me.tpEdit.SuspendLayout()
+        Me.pnlNew.SuspendLayout()
+        Me.tpOther.SuspendLayout()
+        Me.pnlOwner.SuspendLayout()
+        Me.pnlExit.SuspendLayout()
+        CType(Me.dgvView, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'ssStatus
+        '
+        Me.ssStatus.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tspbInfo, Me.tsslblInfo})
+        Me.ssStatus.Location = New System.Drawing.Point(0, 482)
+        Me.ssStatus.Name = "ssStatus"
+        Me.ssStatus.Size = New System.Drawing.Size(592, 22)
+        Me.ssStatus.TabIndex = 34
+        Me.ssStatus.Text = "StatusStrip1"
+        '
+        'tspbInfo
+        '
+        Me.tspbInfo.Name = "tspbInfo"
+        Me.tspbInfo.Size = New System.Drawing.Size(100, 16)
+        '
+        'tsslblInfo
+        '
+        Me.tsslblInfo.Name = "tsslblInfo"
+        Me.tsslblInfo.Size = New System.Drawing.Size(0, 17)
+        '
+        'pnlView
+        '
+        Me.pnlView.Controls.Add(Me.tcView)
+        Me.pnlView.Controls.Add(Me.pnlOwner)
+        Me.pnlView.Controls.Add(Me.pnlExit)
+        Me.pnlView.Dock = System.Windows.Forms.DockStyle.Left
+        Me.pnlView.Location = New System.Drawing.Point(0, 0)
+        Me.pnlView.Name = "pnlView"
+        Me.pnlView.Padding = New System.Windows.Forms.Padding(16, 16, 16, 0)
+        Me.pnlView.Size = New System.Drawing.Size(208, 482)
+        Me.pnlView.TabIndex = 1
+        '
+        'tcView
+        '
+        Me.tcView.Controls.Add(Me.tpSearch)
+        Me.tcView.Controls.Add(Me.tpEdit)
+        Me.tcView.Controls.Add(Me.tpOther)
+        Me.tcView.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.tcView.Location = New System.Drawing.Point(16, 104)
+        Me.tcView.Name = "tcView"
+        Me.tcView.SelectedIndex = 0
+        Me.tcView.Size = New System.Drawing.Size(176, 325)
+        Me.tcView.TabIndex = 6
+        '
+        'tpSearch
+        '
+        Me.tpSearch.Controls.Add(Me.pnlClear)
+        Me.tpSearch.Controls.Add(Me.txtSearchGoodsName)
+        Me.tpSearch.Controls.Add(Me.lblSearchGoodsName)
+        Me.tpSearch.Controls.Add(Me.txtSearchGoodsCD)
+        Me.tpSearch.Controls.Add(Me.lblSearchGoodsCD)
+        Me.tpSearch.Controls.Add(Me.txtSearchManegerCD)
+        Me.tpSearch.Controls.Add(Me.lblSearchManegerCD)
+        Me.tpSearch.Location = New System.Drawing.Point(4, 21)
+        Me.tpSearch.Name = "tpSearch"
+        Me.tpSearch.Size = New System.Drawing.Size(168, 240)
+        Me.tpSearch.TabIndex = 0
+        Me.tpSearch.Text = "検索"
+        Me.tpSearch.UseVisualStyleBackColor = True
+        '
+        'pnlClear
+        '
+        Me.pnlClear.Controls.Add(Me.btnClear)
+        Me.pnlClear.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.pnlClear.Location = New System.Drawing.Point(0, 187)
+        Me.pnlClear.Name = "pnlClear"
+        Me.pnlClear.Size = New System.Drawing.Size(168, 53)
+        Me.pnlClear.TabIndex = 13
+        '
+        'btnClear
+        '
+        Me.btnClear.Location = New System.Drawing.Point(8, 16)
+        Me.btnClear.Name = "btnClear"
+        Me.btnClear.Size = New System.Drawing.Size(152, 24)
+        Me.btnClear.TabIndex = 14
+        Me.btnClear.Text = "検索条件のクリア(&C)"
+        Me.btnClear.UseVisualStyleBackColor = True
+        '
+        'txtSearchGoodsName
+        '
+        Me.txtSearchGoodsName.Location = New System.Drawing.Point(8, 112)
+        Me.txtSearchGoodsName.Name = "txtSearchGoodsName"
+        Me.txtSearchGoodsName.Size = New System.Drawing.Size(152, 19)
+        Me.txtSearchGoodsName.TabIndex = 12
+        '
+        'lblSearchGoodsName
+        '
+        Me.lblSearchGoodsName.AutoSize = True
+        Me.lblSearchGoodsName.Location = New System.Drawing.Point(8, 96)
+        Me.lblSearchGoodsName.Name = "lblSearchGoodsName"
+        Me.lblSearchGoodsName.Size = New System.Drawing.Size(41, 12)
+        Me.lblSearchGoodsName.TabIndex = 11
+        Me.lblSearchGoodsName.Text = "商品名"
+        '
+        'txtSearchGoodsCD
+        '
+        Me.txtSearchGoodsCD.Location = New System.Drawing.Point(8, 72)
+        Me.txtSearchGoodsCD.Name = "txtSearchGoodsCD"
+        Me.txtSearchGoodsCD.Size = New System.Drawing.Size(152, 19)
+        Me.txtSearchGoodsCD.TabIndex = 10
+        '
+        'lblSearchGoodsCD
+        '
+        Me.lblSearchGoodsCD.AutoSize = True
+        Me.lblSearchGoodsCD.Location = New System.Drawing.Point(8, 56)
+        Me.lblSearchGoodsCD.Name = "lblSearchGoodsCD"
+        Me.lblSearchGoodsCD.Size = New System.Drawing.Size(45, 12)
+        Me.lblSearchGoodsCD.TabIndex = 9
+        Me.lblSearchGoodsCD.Text = "商品CD"
+        '
+        'txtSearchManegerCD
+        '
+        Me.txtSearchManegerCD.Location = New System.Drawing.Point(8, 32)
+        Me.txtSearchManegerCD.Name = "txtSearchManegerCD"
+        Me.txtSearchManegerCD.Size = New System.Drawing.Size(152, 19)
+        Me.txtSearchManegerCD.TabIndex = 8
+        '
+        'lblSearchManegerCD
+        '
+        Me.lblSearchManegerCD.AutoSize = True
+        Me.lblSearchManegerCD.Location = New System.Drawing.Point(8, 16)
+        Me.lblSearchManegerCD.Name = "lblSearchManegerCD"
+        Me.lblSearchManegerCD.Size = New System.Drawing.Size(45, 12)
+        Me.lblSearchManegerCD.TabIndex = 7
+        Me.lblSearchManegerCD.Text = "管理CD"
+        '
+        'tpEdit
+        '
+        Me.tpEdit.Controls.Add(Me.pnlNew)
+        Me.tpEdit.Controls.Add(Me.txtEditVolume)
+        Me.tpEdit.Controls.Add(Me.lblEditVolume)
+        Me.tpEdit.Controls.Add(Me.txtEditWeight)
+        Me.tpEdit.Controls.Add(Me.lblEditWeight)
+        Me.tpEdit.Controls.Add(Me.txtEditGoodsName)
+        Me.tpEdit.Controls.Add(Me.lblEditGoodsName)
+        Me.tpEdit.Controls.Add(Me.txtEditGoodsCD)
+        Me.tpEdit.Controls.Add(Me.lblEditGoodsCD)
+        Me.tpEdit.Controls.Add(Me.txtEditManegerCD)
+        Me.tpEdit.Controls.Add(Me.lblEditMangerCD)
+        Me.tpEdit.Location = New System.Drawing.Point(4, 21)
+        Me.tpEdit.Name = "tpEdit"
+        Me.tpEdit.Size = New System.Drawing.Size(168, 300)
+        Me.tpEdit.TabIndex = 1
+        Me.tpEdit.Text = "編集"
+        Me.tpEdit.UseVisualStyleBackColor = True
+        '
+        'pnlNew
+        '
+        Me.pnlNew.Controls.Add(Me.btnNew)
+        Me.pnlNew.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.pnlNew.Location = New System.Drawing.Point(0, 247)
+        Me.pnlNew.Name = "pnlNew"
+        Me.pnlNew.Size = New System.Drawing.Size(168, 53)
+        Me.pnlNew.TabIndex = 25
+        '
+        'btnNew
+        '
+        Me.btnNew.Location = New System.Drawing.Point(8, 16)
+        Me.btnNew.Name = "btnNew"
+        Me.btnNew.Size = New System.Drawing.Size(152, 24)
+        Me.btnNew.TabIndex = 26
+        Me.btnNew.Text = "登録(&E)"
+        Me.btnNew.UseVisualStyleBackColor = True
+        '
+        'txtEditVolume
+        '
+        Me.txtEditVolume.Location = New System.Drawing.Point(8, 192)
+        Me.txtEditVolume.Name = "txtEditVolume"
+        Me.txtEditVolume.Size = New System.Drawing.Size(152, 19)
+        Me.txtEditVolume.TabIndex = 24
+        '
+        'lblEditVolume
+        '
+        Me.lblEditVolume.AutoSize = True
+        Me.lblEditVolume.Location = New System.Drawing.Point(8, 176)
+        Me.lblEditVolume.Name = "lblEditVolume"
+        Me.lblEditVolume.Size = New System.Drawing.Size(29, 12)
+        Me.lblEditVolume.TabIndex = 23
+        Me.lblEditVolume.Text = "才数"
+        '
+        'txtEditWeight
+        '
+        Me.txtEditWeight.Location = New System.Drawing.Point(8, 152)
+        Me.txtEditWeight.Name = "txtEditWeight"
+        Me.txtEditWeight.Size = New System.Drawing.Size(152, 19)
+        Me.txtEditWeight.TabIndex = 22
+        '
+        'lblEditWeight
+        '
+        Me.lblEditWeight.AutoSize = True
+        Me.lblEditWeight.Location = New System.Drawing.Point(8, 136)
+        Me.lblEditWeight.Name = "lblEditWeight"
+        Me.lblEditWeight.Size = New System.Drawing.Size(49, 12)
+        Me.lblEditWeight.TabIndex = 21
+        Me.lblEditWeight.Text = "重量(kg)"
+        '
+        'txtEditGoodsName
+        '
+        Me.txtEditGoodsName.Location = New System.Drawing.Point(8, 112)
+        Me.txtEditGoodsName.Name = "txtEditGoodsName"
+        Me.txtEditGoodsName.Size = New System.Drawing.Size(152, 19)
+        Me.txtEditGoodsName.TabIndex = 20
+        '
+        'lblEditGoodsName
+        '
+        Me.lblEditGoodsName.AutoSize = True
+        Me.lblEditGoodsName.Location = New System.Drawing.Point(8, 96)
+        Me.lblEditGoodsName.Name = "lblEditGoodsName"
+        Me.lblEditGoodsName.Size = New System.Drawing.Size(51, 12)
+        Me.lblEditGoodsName.TabIndex = 19
+        Me.lblEditGoodsName.Text = "商品名 *"
+        '
+        'txtEditGoodsCD
+        '
+        Me.txtEditGoodsCD.Location = New System.Drawing.Point(8, 72)
+        Me.txtEditGoodsCD.Name = "txtEditGoodsCD"
+        Me.txtEditGoodsCD.Size = New System.Drawing.Size(152, 19)
+        Me.txtEditGoodsCD.TabIndex = 18
+        '
+        'lblEditGoodsCD
+        '
+        Me.lblEditGoodsCD.AutoSize = True
+        Me.lblEditGoodsCD.Location = New System.Drawing.Point(8, 56)
+        Me.lblEditGoodsCD.Name = "lblEditGoodsCD"
+        Me.lblEditGoodsCD.Size = New System.Drawing.Size(45, 12)
+        Me.lblEditGoodsCD.TabIndex = 17
+        Me.lblEditGoodsCD.Text = "商品CD"
+        '
+        'txtEditManegerCD
+        '
+        Me.txtEditManegerCD.Location = New System.Drawing.Point(8, 32)
+        Me.txtEditManegerCD.Name = "txtEditManegerCD"
+        Me.txtEditManegerCD.Size = New System.Drawing.Size(152, 19)
+        Me.txtEditManegerCD.TabIndex = 16
+        '
+        'lblEditMangerCD
+        '
+        Me.lblEditMangerCD.AutoSize = True
+        Me.lblEditMangerCD.Location = New System.Drawing.Point(8, 16)
+        Me.lblEditMangerCD.Name = "lblEditMangerCD"
+        Me.lblEditMangerCD.Size = New System.Drawing.Size(45, 12)
+        Me.lblEditMangerCD.TabIndex = 15
+        Me.lblEditMangerCD.Text = "管理CD"
+        '
+        'tpOther
+        '
+        Me.tpOther.Controls.Add(Me.btnPrint)
+        Me.tpOther.Controls.Add(Me.btnPreview)
+        Me.tpOther.Controls.Add(Me.btnExport)
+        Me.tpOther.Controls.Add(Me.btnImport)
+        Me.tpOther.Location = New System.Drawing.Point(4, 21)
+        Me.tpOther.Name = "tpOther"
+        Me.tpOther.Size = New System.Drawing.Size(168, 300)
+        Me.tpOther.TabIndex = 2
+        Me.tpOther.Text = "その他"
+        Me.tpOther.UseVisualStyleBackColor = True
+        '
+        'btnPrint
+        '
+        Me.btnPrint.Location = New System.Drawing.Point(8, 128)
+        Me.btnPrint.Name = "btnPrint"
+        Me.btnPrint.Size = New System.Drawing.Size(152, 24)
+        Me.btnPrint.TabIndex = 30
+        Me.btnPrint.Text = "印刷(&P)"
+        Me.btnPrint.UseVisualStyleBackColor = True
+        '
+        'btnPreview
+        '
+        Me.btnPreview.Location = New System.Drawing.Point(8, 96)
+        Me.btnPreview.Name = "btnPreview"
+        Me.btnPreview.Size = New System.Drawing.Size(152, 24)
+        Me.btnPreview.TabIndex = 29
+        Me.btnPreview.Text = "印刷プレビュー(&V)"
+        Me.btnPreview.UseVisualStyleBackColor = True
+        '
+        'btnExport
+        '
+        Me.btnExport.Location = New System.Drawing.Point(8, 48)
+        Me.btnExport.Name = "btnExport"
+        Me.btnExport.Size = New System.Drawing.Size(152, 24)
+        Me.btnExport.TabIndex = 28
+        Me.btnExport.Text = "エクスポート(&E)"
+        Me.btnExport.UseVisualStyleBackColor = True
+        '
+        'btnImport
+        '
+        Me.btnImport.Location = New System.Drawing.Point(8, 16)
+        Me.btnImport.Name = "btnImport"
+        Me.btnImport.Size = New System.Drawing.Size(152, 24)
+        Me.btnImport.TabIndex = 27
+        Me.btnImport.Text = "インポート(&I)"
+        Me.btnImport.UseVisualStyleBackColor = True
+        '
+        'pnlOwner
+        '
+        Me.pnlOwner.Controls.Add(Me.txtOwnerCD)
+        Me.pnlOwner.Controls.Add(Me.lblOwner)
+        Me.pnlOwner.Controls.Add(Me.cbOwnerName)
+        Me.pnlOwner.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlOwner.Location = New System.Drawing.Point(16, 16)
+        Me.pnlOwner.Name = "pnlOwner"
+        Me.pnlOwner.Padding = New System.Windows.Forms.Padding(8)
+        Me.pnlOwner.Size = New System.Drawing.Size(176, 88)
+        Me.pnlOwner.TabIndex = 2
+        '
+        'txtOwnerCD
+        '
+        Me.txtOwnerCD.Location = New System.Drawing.Point(0, 24)
+        Me.txtOwnerCD.Name = "txtOwnerCD"
+        Me.txtOwnerCD.Size = New System.Drawing.Size(176, 19)
+        Me.txtOwnerCD.TabIndex = 4
+        '
+        'lblOwner
+        '
+        Me.lblOwner.AutoSize = True
+        Me.lblOwner.Location = New System.Drawing.Point(0, 8)
+        Me.lblOwner.Name = "lblOwner"
+        Me.lblOwner.Size = New System.Drawing.Size(29, 12)
+        Me.lblOwner.TabIndex = 3
+        Me.lblOwner.Text = "荷主"
+        '
+        'cbOwnerName
+        '
+        Me.cbOwnerName.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cbOwnerName.FormattingEnabled = True
+        Me.cbOwnerName.Location = New System.Drawing.Point(0, 48)
+        Me.cbOwnerName.Name = "cbOwnerName"
+        Me.cbOwnerName.Size = New System.Drawing.Size(176, 20)
+        Me.cbOwnerName.TabIndex = 5
+        '
+        'pnlExit
+        '
+        Me.pnlExit.Controls.Add(Me.btnExit)
+        Me.pnlExit.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.pnlExit.Location = New System.Drawing.Point(16, 429)
+        Me.pnlExit.Name = "pnlExit"
+        Me.pnlExit.Size = New System.Drawing.Size(176, 53)
+        Me.pnlExit.TabIndex = 31
+        '
+        'btnExit
+        '
+        Me.btnExit.Location = New System.Drawing.Point(0, 16)
+        Me.btnExit.Name = "btnExit"
+        Me.btnExit.Size = New System.Drawing.Size(176, 25)
+        Me.btnExit.TabIndex = 32
+        Me.btnExit.Text = "終了(&X)"
+        Me.btnExit.UseVisualStyleBackColor = True
+        '
+        'dgvView
+        '
+        Me.dgvView.AllowUserToAddRows = False
+        Me.dgvView.AllowUserToDeleteRows = False
+        Me.dgvView.AllowUserToResizeRows = False
+        Me.dgvView.ClipboardCopyMode = System.Windows.Forms.DataGridViewClipboardCopyMode.EnableWithoutHeaderText
+        Me.dgvView.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.DisableResizing
+        Me.dgvView.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.dgvView.Location = New System.Drawing.Point(208, 0)
+        Me.dgvView.MultiSelect = False
+        Me.dgvView.Name = "dgvView"
+        Me.dgvView.ReadOnly = True
+        Me.dgvView.RowHeadersWidthSizeMode = System.Windows.Forms.DataGridViewRowHeadersWidthSizeMode.DisableResizing
+        Me.dgvView.RowTemplate.Height = 21
+        Me.dgvView.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+        Me.dgvView.ShowCellToolTips = False
+        Me.dgvView.ShowEditingIcon = False
+        Me.dgvView.Size = New System.Drawing.Size(384, 482)
+        Me.dgvView.TabIndex = 33
+        '
+        'frmInfoGoods
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(592, 504)
+        Me.Controls.Add(Me.dgvView)
+        Me.Controls.Add(Me.pnlView)
+        Me.Controls.Add(Me.ssStatus)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Name = "frmInfoGoods"
+        Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
+        Me.ssStatus.ResumeLayout(False)
+        Me.ssStatus.PerformLayout()
+        Me.pnlView.ResumeLayout(False)
+        Me.tcView.ResumeLayout(False)
+        Me.tpSearch.ResumeLayout(False)
+        Me.tpSearch.PerformLayout()
+        Me.pnlClear.ResumeLayout(False)
+        Me.tpEdit.ResumeLayout(False)
+        Me.tpEdit.PerformLayout()
+        Me.pnlNew.ResumeLayout(False)
+        Me.tpOther.ResumeLayout(False)
+        Me.pnlOwner.ResumeLayout(False)
+        Me.pnlOwner.PerformLayout()
+        Me.pnlExit.ResumeLayout(False)
+        CType(Me.dgvView, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents ssStatus As System.Windows.Forms.StatusStrip
+    Friend WithEvents tspbInfo As System.Windows.Forms.ToolStripProgressBar
+    Friend WithEvents tsslblInfo As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents pnlView As System.Windows.Forms.Panel
+    Friend WithEvents pnlExit As System.Windows.Forms.Panel
+    Friend WithEvents btnExit As System.Windows.Forms.Button
+    Friend WithEvents dgvView As DataGridViewEX
+    Friend WithEvents pnlOwner As System.Windows.Forms.Panel
+    Friend WithEvents cbOwnerName As System.Windows.Forms.ComboBox
+    Friend WithEvents tcView As System.Windows.Forms.TabControl
+    Friend WithEvents tpSearch As System.Windows.Forms.TabPage
+    Friend WithEvents pnlClear As System.Windows.Forms.Panel
+    Friend WithEvents btnClear As System.Windows.Forms.Button
+    Friend WithEvents txtSearchGoodsName As System.Windows.Forms.TextBox
+    Friend WithEvents lblSearchGoodsName As System.Windows.Forms.Label
+    Friend WithEvents txtSearchGoodsCD As System.Windows.Forms.TextBox
+    Friend WithEvents lblSearchGoodsCD As System.Windows.Forms.Label
+    Friend WithEvents txtSearchManegerCD As System.Windows.Forms.TextBox
+    Friend WithEvents lblSearchManegerCD As System.Windows.Forms.Label
+    Friend WithEvents tpEdit As System.Windows.Forms.TabPage
+    Friend WithEvents pnlNew As System.Windows.Forms.Panel
+    Friend WithEvents btnNew As System.Windows.Forms.Button
+    Friend WithEvents txtEditVolume As System.Windows.Forms.TextBox
+    Friend WithEvents lblEditVolume As System.Windows.Forms.Label
+    Friend WithEvents txtEditWeight As System.Windows.Forms.TextBox
+    Friend WithEvents lblEditWeight As System.Windows.Forms.Label
+    Friend WithEvents txtEditGoodsName As System.Windows.Forms.TextBox
+    Friend WithEvents lblEditGoodsName As System.Windows.Forms.Label
+    Friend WithEvents txtEditGoodsCD As System.Windows.Forms.TextBox
+    Friend WithEvents lblEditGoodsCD As System.Windows.Forms.Label
+    Friend WithEvents txtEditManegerCD As System.Windows.Forms.TextBox
+    Friend WithEvents lblEditMangerCD As System.Windows.Forms.Label
+    Friend WithEvents tpOther As System.Windows.Forms.TabPage
+    Friend WithEvents btnPrint As System.Windows.Forms.Button
+    Friend WithEvents btnPreview As System.Windows.Forms.Button
+    Friend WithEvents btnExport As System.Windows.Forms.Button
+    Friend WithEvents btnImport As System.Windows.Forms.Button
+    Friend WithEvents lblOwner As System.Windows.Forms.Label
+    Friend WithEvents txtOwnerCD As System.Windows.Forms.TextBox
+End Class

@@ -1,0 +1,400 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmInfoUser
+    Inherits System.Windows.Forms.Form
+
+    'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Windows フォーム デザイナーで必要です。
+    Private components As System.ComponentModel.IContainer
+
+    'メモ: 以下のプロシージャは Windows フォーム デザイナーで必要です。
+    'Windows フォーム デザイナーを使用して変更できます。  
+    'コード エディターを使って変更しないでください。
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmInfoUser))
+        Me.ssStatus = New System.Windows.Forms.StatusStrip
+        Me.tspbInfo = New System.Windows.Forms.ToolStripProgressBar
+        Me.tsslblInfo = New System.Windows.Forms.ToolStripStatusLabel
+        Me.pnlView = New System.Windows.Forms.Panel
+        Me.tcView = New System.Windows.Forms.TabControl
+        Me.tpSearch = New System.Windows.Forms.TabPage
+        Me.pnlClear = New System.Windows.Forms.Panel
+        Me.btnClear = New System.Windows.Forms.Button
+        Me.txtSearchUserName = New System.Windows.Forms.TextBox
+        Me.lblSearchUserName = New System.Windows.Forms.Label
+        Me.txtSearchUserCD = New System.Windows.Forms.TextBox
+        Me.lblSearchUserCD = New System.Windows.Forms.Label
+        Me.tpEdit = New System.Windows.Forms.TabPage
+        Me.pnlNew = New System.Windows.Forms.Panel
+        Me.btnNew = New System.Windows.Forms.Button
+        Me.txtEditPassword = New System.Windows.Forms.TextBox
+        Me.lblEditPassword = New System.Windows.Forms.Label
+        Me.txtEditUserName = New System.Windows.Forms.TextBox
+        Me.lblEditUserName = New System.Windows.Forms.Label
+        Me.txtEditUserCD = New System.Windows.Forms.TextBox
+        Me.lblEditUserCD = New System.Windows.Forms.Label
+        Me.tpOther = New System.Windows.Forms.TabPage
+        Me.btnPrint = New System.Windows.Forms.Button
+        Me.btnPreview = New System.Windows.Forms.Button
+        Me.btnExport = New System.Windows.Forms.Button
+        Me.btnImport = New System.Windows.Forms.Button
+        Me.pnlExit = New System.Windows.Forms.Panel
+        Me.btnExit = New System.Windows.Forms.Button
+        Me.dgvView = New 在庫マネージャー.DataGridViewEX
+        Me.ssStatus.SuspendLayout()
+        Me.pnlView.SuspendLayout()
+        Me.tcView.SuspendLayout()
+        Me.tpSearch.SuspendLayout()
+        Me.pnlClear.SuspendLayout()
+        Me.tpEdit.SuspendLayout()
+        Me.pnlNew.SuspendLayout()
+        Me.tpOther.SuspendLayout()
+        Me.pnlExit.SuspendLayout()
+        CType(Me.dgvView, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'ssStatus
+        '
+        Me.ssStatus.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tspbInfo, Me.tsslblInfo})
+        Me.ssStatus.Location = New System.Drawing.Point(0, 351)
+        Me.ssStatus.Name = "ssStatus"
+        Me.ssStatus.Size = New System.Drawing.Size(592, 22)
+        Me.ssStatus.TabIndex = 23
+        Me.ssStatus.Text = "StatusStrip1"
+        '
+        'tspbInfo
+        '
+        Me.tspbInfo.Name = "tspbInfo"
+        Me.tspbInfo.Size = New System.Drawing.Size(100, 16)
+        '
+        'tsslblInfo
+        '
+        Me.tsslblInfo.Name = "tsslblInfo"
+        Me.tsslblInfo.Size = New System.Drawing.Size(0, 17)
+        '
+        'pnlView
+        '
+        Me.pnlView.Controls.Add(Me.tcView)
+        Me.pnlView.Controls.Add(Me.pnlExit)
+        Me.pnlView.Dock = System.Windows.Forms.DockStyle.Left
+        Me.pnlView.Location = New System.Drawing.Point(0, 0)
+        Me.pnlView.Name = "pnlView"
+        Me.pnlView.Padding = New System.Windows.Forms.Padding(16, 16, 16, 0)
+        Me.pnlView.Size = New System.Drawing.Size(208, 351)
+        Me.pnlView.TabIndex = 1
+        '
+        'tcView
+        '
+        Me.tcView.Controls.Add(Me.tpSearch)
+        Me.tcView.Controls.Add(Me.tpEdit)
+        Me.tcView.Controls.Add(Me.tpOther)
+        Me.tcView.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.tcView.Location = New System.Drawing.Point(16, 16)
+        Me.tcView.Name = "tcView"
+        Me.tcView.SelectedIndex = 0
+        Me.tcView.Size = New System.Drawing.Size(176, 282)
+        Me.tcView.TabIndex = 2
+        '
+        'tpSearch
+        '
+        Me.tpSearch.Controls.Add(Me.pnlClear)
+        Me.tpSearch.Controls.Add(Me.txtSearchUserName)
+        Me.tpSearch.Controls.Add(Me.lblSearchUserName)
+        Me.tpSearch.Controls.Add(Me.txtSearchUserCD)
+        Me.tpSearch.Controls.Add(Me.lblSearchUserCD)
+        Me.tpSearch.Location = New System.Drawing.Point(4, 21)
+        Me.tpSearch.Name = "tpSearch"
+        Me.tpSearch.Size = New System.Drawing.Size(168, 257)
+        Me.tpSearch.TabIndex = 0
+        Me.tpSearch.Text = "検索"
+        Me.tpSearch.UseVisualStyleBackColor = True
+        '
+        'pnlClear
+        '
+        Me.pnlClear.Controls.Add(Me.btnClear)
+        Me.pnlClear.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.pnlClear.Location = New System.Drawing.Point(0, 204)
+        Me.pnlClear.Name = "pnlClear"
+        Me.pnlClear.Size = New System.Drawing.Size(168, 53)
+        Me.pnlClear.TabIndex = 6
+        '
+        'btnClear
+        '
+        Me.btnClear.Location = New System.Drawing.Point(8, 16)
+        Me.btnClear.Name = "btnClear"
+        Me.btnClear.Size = New System.Drawing.Size(152, 24)
+        Me.btnClear.TabIndex = 7
+        Me.btnClear.Text = "検索条件のクリア(&C)"
+        Me.btnClear.UseVisualStyleBackColor = True
+        '
+        'txtSearchUserName
+        '
+        Me.txtSearchUserName.Location = New System.Drawing.Point(8, 72)
+        Me.txtSearchUserName.Name = "txtSearchUserName"
+        Me.txtSearchUserName.Size = New System.Drawing.Size(152, 19)
+        Me.txtSearchUserName.TabIndex = 5
+        '
+        'lblSearchUserName
+        '
+        Me.lblSearchUserName.AutoSize = True
+        Me.lblSearchUserName.Location = New System.Drawing.Point(8, 56)
+        Me.lblSearchUserName.Name = "lblSearchUserName"
+        Me.lblSearchUserName.Size = New System.Drawing.Size(57, 12)
+        Me.lblSearchUserName.TabIndex = 4
+        Me.lblSearchUserName.Text = "ユーザー名"
+        '
+        'txtSearchUserCD
+        '
+        Me.txtSearchUserCD.Location = New System.Drawing.Point(8, 32)
+        Me.txtSearchUserCD.Name = "txtSearchUserCD"
+        Me.txtSearchUserCD.Size = New System.Drawing.Size(152, 19)
+        Me.txtSearchUserCD.TabIndex = 3
+        '
+        'lblSearchUserCD
+        '
+        Me.lblSearchUserCD.AutoSize = True
+        Me.lblSearchUserCD.Location = New System.Drawing.Point(8, 16)
+        Me.lblSearchUserCD.Name = "lblSearchUserCD"
+        Me.lblSearchUserCD.Size = New System.Drawing.Size(61, 12)
+        Me.lblSearchUserCD.TabIndex = 2
+        Me.lblSearchUserCD.Text = "ユーザーCD"
+        '
+        'tpEdit
+        '
+        Me.tpEdit.Controls.Add(Me.pnlNew)
+        Me.tpEdit.Controls.Add(Me.txtEditPassword)
+        Me.tpEdit.Controls.Add(Me.lblEditPassword)
+        Me.tpEdit.Controls.Add(Me.txtEditUserName)
+        Me.tpEdit.Controls.Add(Me.lblEditUserName)
+        Me.tpEdit.Controls.Add(Me.txtEditUserCD)
+        Me.tpEdit.Controls.Add(Me.lblEditUserCD)
+        Me.tpEdit.Location = New System.Drawing.Point(4, 21)
+        Me.tpEdit.Name = "tpEdit"
+        Me.tpEdit.Size = New System.Drawing.Size(168, 257)
+        Me.tpEdit.TabIndex = 1
+        Me.tpEdit.Text = "編集"
+        Me.tpEdit.UseVisualStyleBackColor = True
+        '
+        'pnlNew
+        '
+        Me.pnlNew.Controls.Add(Me.btnNew)
+        Me.pnlNew.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.pnlNew.Location = New System.Drawing.Point(0, 204)
+        Me.pnlNew.Name = "pnlNew"
+        Me.pnlNew.Size = New System.Drawing.Size(168, 53)
+        Me.pnlNew.TabIndex = 14
+        '
+        'btnNew
+        '
+        Me.btnNew.Location = New System.Drawing.Point(8, 16)
+        Me.btnNew.Name = "btnNew"
+        Me.btnNew.Size = New System.Drawing.Size(152, 24)
+        Me.btnNew.TabIndex = 15
+        Me.btnNew.Text = "登録(&E)"
+        Me.btnNew.UseVisualStyleBackColor = True
+        '
+        'txtEditPassword
+        '
+        Me.txtEditPassword.Location = New System.Drawing.Point(8, 112)
+        Me.txtEditPassword.Name = "txtEditPassword"
+        Me.txtEditPassword.Size = New System.Drawing.Size(152, 19)
+        Me.txtEditPassword.TabIndex = 13
+        '
+        'lblEditPassword
+        '
+        Me.lblEditPassword.AutoSize = True
+        Me.lblEditPassword.Location = New System.Drawing.Point(8, 96)
+        Me.lblEditPassword.Name = "lblEditPassword"
+        Me.lblEditPassword.Size = New System.Drawing.Size(62, 12)
+        Me.lblEditPassword.TabIndex = 12
+        Me.lblEditPassword.Text = "パスワード *"
+        '
+        'txtEditUserName
+        '
+        Me.txtEditUserName.Location = New System.Drawing.Point(8, 72)
+        Me.txtEditUserName.Name = "txtEditUserName"
+        Me.txtEditUserName.Size = New System.Drawing.Size(152, 19)
+        Me.txtEditUserName.TabIndex = 11
+        '
+        'lblEditUserName
+        '
+        Me.lblEditUserName.AutoSize = True
+        Me.lblEditUserName.Location = New System.Drawing.Point(8, 56)
+        Me.lblEditUserName.Name = "lblEditUserName"
+        Me.lblEditUserName.Size = New System.Drawing.Size(67, 12)
+        Me.lblEditUserName.TabIndex = 10
+        Me.lblEditUserName.Text = "ユーザー名 *"
+        '
+        'txtEditUserCD
+        '
+        Me.txtEditUserCD.Location = New System.Drawing.Point(8, 32)
+        Me.txtEditUserCD.Name = "txtEditUserCD"
+        Me.txtEditUserCD.Size = New System.Drawing.Size(152, 19)
+        Me.txtEditUserCD.TabIndex = 9
+        '
+        'lblEditUserCD
+        '
+        Me.lblEditUserCD.AutoSize = True
+        Me.lblEditUserCD.Location = New System.Drawing.Point(8, 16)
+        Me.lblEditUserCD.Name = "lblEditUserCD"
+        Me.lblEditUserCD.Size = New System.Drawing.Size(71, 12)
+        Me.lblEditUserCD.TabIndex = 8
+        Me.lblEditUserCD.Text = "ユーザーCD *"
+        '
+        'tpOther
+        '
+        Me.tpOther.Controls.Add(Me.btnPrint)
+        Me.tpOther.Controls.Add(Me.btnPreview)
+        Me.tpOther.Controls.Add(Me.btnExport)
+        Me.tpOther.Controls.Add(Me.btnImport)
+        Me.tpOther.Location = New System.Drawing.Point(4, 21)
+        Me.tpOther.Name = "tpOther"
+        Me.tpOther.Size = New System.Drawing.Size(168, 257)
+        Me.tpOther.TabIndex = 2
+        Me.tpOther.Text = "その他"
+        Me.tpOther.UseVisualStyleBackColor = True
+        '
+        'btnPrint
+        '
+        Me.btnPrint.Location = New System.Drawing.Point(8, 128)
+        Me.btnPrint.Name = "btnPrint"
+        Me.btnPrint.Size = New System.Drawing.Size(152, 24)
+        Me.btnPrint.TabIndex = 19
+        Me.btnPrint.Text = "印刷(&P)"
+        Me.btnPrint.UseVisualStyleBackColor = True
+        '
+        'btnPreview
+        '
+        Me.btnPreview.Location = New System.Drawing.Point(8, 96)
+        Me.btnPreview.Name = "btnPreview"
+        Me.btnPreview.Size = New System.Drawing.Size(152, 24)
+        Me.btnPreview.TabIndex = 18
+        Me.btnPreview.Text = "印刷プレビュー(&V)"
+        Me.btnPreview.UseVisualStyleBackColor = True
+        '
+        'btnExport
+        '
+        Me.btnExport.Location = New System.Drawing.Point(8, 48)
+        Me.btnExport.Name = "btnExport"
+        Me.btnExport.Size = New System.Drawing.Size(152, 24)
+        Me.btnExport.TabIndex = 17
+        Me.btnExport.Text = "エクスポート(&E)"
+        Me.btnExport.UseVisualStyleBackColor = True
+        '
+        'btnImport
+        '
+        Me.btnImport.Location = New System.Drawing.Point(8, 16)
+        Me.btnImport.Name = "btnImport"
+        Me.btnImport.Size = New System.Drawing.Size(152, 24)
+        Me.btnImport.TabIndex = 16
+        Me.btnImport.Text = "インポート(&I)"
+        Me.btnImport.UseVisualStyleBackColor = True
+        '
+        'pnlExit
+        '
+        Me.pnlExit.Controls.Add(Me.btnExit)
+        Me.pnlExit.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.pnlExit.Location = New System.Drawing.Point(16, 298)
+        Me.pnlExit.Name = "pnlExit"
+        Me.pnlExit.Size = New System.Drawing.Size(176, 53)
+        Me.pnlExit.TabIndex = 20
+        '
+        'btnExit
+        '
+        Me.btnExit.Location = New System.Drawing.Point(0, 16)
+        Me.btnExit.Name = "btnExit"
+        Me.btnExit.Size = New System.Drawing.Size(176, 25)
+        Me.btnExit.TabIndex = 21
+        Me.btnExit.Text = "終了(&X)"
+        Me.btnExit.UseVisualStyleBackColor = True
+        '
+        'dgvView
+        '
+        Me.dgvView.AllowUserToAddRows = False
+        Me.dgvView.AllowUserToDeleteRows = False
+        Me.dgvView.AllowUserToResizeRows = False
+        Me.dgvView.ClipboardCopyMode = System.Windows.Forms.DataGridViewClipboardCopyMode.EnableWithoutHeaderText
+        Me.dgvView.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.DisableResizing
+        Me.dgvView.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.dgvView.Location = New System.Drawing.Point(208, 0)
+        Me.dgvView.MultiSelect = False
+        Me.dgvView.Name = "dgvView"
+        Me.dgvView.ReadOnly = True
+        Me.dgvView.RowHeadersWidthSizeMode = System.Windows.Forms.DataGridViewRowHeadersWidthSizeMode.DisableResizing
+        Me.dgvView.RowTemplate.Height = 21
+        Me.dgvView.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+        Me.dgvView.ShowCellToolTips = False
+        Me.dgvView.ShowEditingIcon = False
+        Me.dgvView.Size = New System.Drawing.Size(384, 351)
+        Me.dgvView.TabIndex = 22
+        '
+        'frmInfoUser
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(592, 373)
+        Me.Controls.Add(Me.dgvView)
+        Me.Controls.Add(Me.pnlView)
+        Me.Controls.Add(Me.ssStatus)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Name = "frmInfoUser"
+        Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
+        Me.ssStatus.ResumeLayout(False)
+        Me.ssStatus.PerformLayout()
+        Me.pnlView.ResumeLayout(False)
+        Me.tcView.ResumeLayout(False)
+        Me.tpSearch.ResumeLayout(False)
+        Me.tpSearch.PerformLayout()
+        Me.pnlClear.ResumeLayout(False)
+        Me.tpEdit.ResumeLayout(False)
+        Me.tpEdit.PerformLayout()
+        Me.pnlNew.ResumeLayout(False)
+        Me.tpOther.ResumeLayout(False)
+        Me.pnlExit.ResumeLayout(False)
+        CType(Me.dgvView, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents ssStatus As System.Windows.Forms.StatusStrip
+    Friend WithEvents tspbInfo As System.Windows.Forms.ToolStripProgressBar
+    Friend WithEvents tsslblInfo As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents pnlView As System.Windows.Forms.Panel
+    Friend WithEvents tcView As System.Windows.Forms.TabControl
+    Friend WithEvents tpSearch As System.Windows.Forms.TabPage
+    Friend WithEvents txtSearchUserName As System.Windows.Forms.TextBox
+    Friend WithEvents lblSearchUserName As System.Windows.Forms.Label
+    Friend WithEvents txtSearchUserCD As System.Windows.Forms.TextBox
+    Friend WithEvents lblSearchUserCD As System.Windows.Forms.Label
+    Friend WithEvents tpEdit As System.Windows.Forms.TabPage
+    Friend WithEvents txtEditPassword As System.Windows.Forms.TextBox
+    Friend WithEvents lblEditPassword As System.Windows.Forms.Label
+    Friend WithEvents txtEditUserName As System.Windows.Forms.TextBox
+    Friend WithEvents lblEditUserName As System.Windows.Forms.Label
+    Friend WithEvents txtEditUserCD As System.Windows.Forms.TextBox
+    Friend WithEvents lblEditUserCD As System.Windows.Forms.Label
+    Friend WithEvents tpOther As System.Windows.Forms.TabPage
+    Friend WithEvents btnExport As System.Windows.Forms.Button
+    Friend WithEvents btnImport As System.Windows.Forms.Button
+    Friend WithEvents pnlExit As System.Windows.Forms.Panel
+    Friend WithEvents btnExit As System.Windows.Forms.Button
+    Friend WithEvents btnPrint As System.Windows.Forms.Button
+    Friend WithEvents btnPreview As System.Windows.Forms.Button
+    Friend WithEvents dgvView As _
+        在庫マネージャー.DataGridViewEX
+    Friend WithEvents pnlNew As System.Windows.Forms.Panel
+    Friend WithEvents btnNew As System.Windows.Forms.Button
+    Friend WithEvents pnlClear As System.Windows.Forms.Panel
+    Friend WithEvents btnClear As System.Windows.Forms.Button
+End Class
