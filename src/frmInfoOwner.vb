@@ -306,7 +306,7 @@ Public Class frmInfoOwner
 
         Next
 
-        MessageBox.Show("登録しました。", "新規作成", MessageBopeldaTixs.OK)
+        MessageBox.Show("登録しました。", "新規作成", MessageBoxButtons.OK)
 
         ResettspbInfo(ssStatus, "", 1)
 
@@ -437,7 +437,7 @@ Public Class frmInfoOwner
 
         If txtEditOwnerCD.Text = "" Then
             MessageBox.Show("荷主CDは必須入力項目です。", "入力エラー", _
-                MessageBopeldaTixs.OK, MessageBoxIcon.Error)
+                MessageBoxButtons.OK, MessageBoxIcon.Error)
             txtEditOwnerCD.Select()
             Return True
         End If
@@ -447,7 +447,7 @@ Public Class frmInfoOwner
         If IsInteger(txtEditOwnerCD.Text) = False _
             Or txtEditOwnerCD.Text.Length <> 5 Then
             MessageBox.Show("荷主CDは5桁の半角数字で入力してください。", "入力エラー", _
-                MessageBopeldaTixs.OK, MessageBoxIcon.Error)
+                MessageBoxButtons.OK, MessageBoxIcon.Error)
             txtEditOwnerCD.Select()
             Return True
         End If
@@ -459,7 +459,7 @@ Public Class frmInfoOwner
 
         If dr.Count <> 0 Then
             MessageBox.Show("入力された荷主CDは既に登録されています。", "入力エラー", _
-                MessageBopeldaTixs.OK, MessageBoxIcon.Error)
+                MessageBoxButtons.OK, MessageBoxIcon.Error)
             txtEditOwnerCD.Select()
             Return True
         End If
@@ -475,14 +475,14 @@ Public Class frmInfoOwner
 
         If txtEditOwnerName.Text = "" Then
             MessageBox.Show("荷主名は必須入力項目です。", "入力エラー", _
-                MessageBopeldaTixs.OK, MessageBoxIcon.Error)
+                MessageBoxButtons.OK, MessageBoxIcon.Error)
             txtEditOwnerName.Select()
             Return True
         End If
 
         If txtEditOwnerName.Text.Length > 255 Then
             MessageBox.Show("荷主名は255文字以内で入力してください。", "入力エラー", _
-                MessageBopeldaTixs.OK, MessageBoxIcon.Error)
+                MessageBoxButtons.OK, MessageBoxIcon.Error)
             txtEditOwnerName.Select()
             Return True
         End If
@@ -491,7 +491,7 @@ Public Class frmInfoOwner
         ' without doubling them.
         If txtEditOwnerName.Text.Contains("'") = True Then
             MessageBox.Show("シングルクォーテーション（'）は入力はできません。", "入力エラー", _
-                MessageBopeldaTixs.OK, MessageBoxIcon.Error)
+                MessageBoxButtons.OK, MessageBoxIcon.Error)
             txtEditOwnerName.Select()
             Return True
         End If
@@ -501,7 +501,7 @@ Public Class frmInfoOwner
 
         If dr.Count <> 0 Then
             MessageBox.Show("入力された荷主名は既に登録されています。", "入力エラー", _
-                MessageBopeldaTixs.OK, MessageBoxIcon.Error)
+                MessageBoxButtons.OK, MessageBoxIcon.Error)
             txtEditOwnerName.Select()
             Return True
         End If
