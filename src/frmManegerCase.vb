@@ -53,7 +53,7 @@ Public Class frmManegerCase
             Exit Sub
         End If
 
-        cbOwnerName.SelectedValue = strRsl(0)
+        cbOwnerName.SelectedValue = CInt(strRsl(0))
     End Sub
     Private Sub cbOwnerName_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbOwnerName.SelectedValueChanged
         If CBool(cbOwnerName.DataSource Is Nothing) = True Then
@@ -167,6 +167,7 @@ Public Class frmManegerCase
 
         ' Every matching case row has a unique ケース管理ID, so drRows(0) is the current row.
         drRows(0)("対象商品ID") = SetTableValue(cbEditGoodsCD.SelectedValue)
+        drRows(0)("管理CD") = SetTableValue(GetManegerCD(Convert.ToString(drRows(0)("対象商品ID"))))
         drRows(0)("商品CD") = SetTableValue(cbEditGoodsCD.Text)
         drRows(0)("商品名") = SetTableValue(GetNamefromID("商品", drRows(0)("対象商品ID")))
 
@@ -268,6 +269,11 @@ Public Class frmManegerCase
             Exit Sub
         End If
 
+        ' ケース商品が選択されていない場合
+        If dgvView1.CurrentRow Is Nothing = True Then
+            Exit Sub
+        End If
+
         ' エラーがある場合
         If CheckEditGoods(cbEditGoodsCD) = True OrElse _
             CheckEditCount() = True Then
@@ -325,7 +331,7 @@ Public Class frmManegerCase
         Dim drRows() As DataRow
         Dim dt As DataTable
 
-        If dgvView2.CurrentRow Is Nothing = True Then
+        If dgvView2.CurrentRow Is Nothing = True OrElse dgvView1.CurrentRow Is Nothing = True Then
             Exit Sub
         End If
 
@@ -364,9 +370,9 @@ Public Class frmManegerCase
         Dim dt As DataTable
         Dim i As Integer
 
-        ' This needs a current row in dgvView2, so it does nothing when no goods are shown for the
-        ' case product.
-        If dgvView2.CurrentRow Is Nothing = True Then
+        ' This needs a current row in both grids, so it does nothing when no case product is
+        ' selected or no goods are shown for it.
+        If dgvView2.CurrentRow Is Nothing = True OrElse dgvView1.CurrentRow Is Nothing = True Then
             Exit Sub
         End If
 

@@ -71,7 +71,7 @@ Public Class frmManegerInventory
             ' An unknown code clears the combo selection instead of keeping the previous target.
             Me.cbTargetName.SelectedValue = -1
         Else
-            Me.cbTargetName.SelectedValue = strID(0)
+            Me.cbTargetName.SelectedValue = CInt(strID(0))
         End If
 
     End Sub

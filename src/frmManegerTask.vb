@@ -37,7 +37,7 @@ Public Class frmManegerTask
         If Primary Is Nothing Then
             Me.cbOwnerName.SelectedValue = -1
         Else
-            Me.cbOwnerName.SelectedValue = Primary(0)
+            Me.cbOwnerName.SelectedValue = CInt(Primary(0))
         End If
     End Sub
 
@@ -108,7 +108,7 @@ Public Class frmManegerTask
         rowView(0)("ユーザーID") = MainModule.strUserID
         rowView(0)("ユーザーCD") = SQLModule.GetCDfromID("ユーザー", MainModule.strUserID)
 
-        MainModule.ResettspbInfo(Me.ssStatus, "更新中...", 1)
+        MainModule.ResettspbInfo(Me.ssStatus, "更新中...", 2)
 
         Me.tspbInfo.Value += 1
         UpdateDatabase(rowView(0))
