@@ -53,7 +53,7 @@ Public Class frmInfoCustomer
             cbOwnerName.SelectedValue = -1  '//荷主名の値を初期値-1にする
         Else                                '//対応するCDデータがある場合
             '// フィールドの値を荷主名コンボボックスの選択アイテムに設定
-            cbOwnerName.SelectedValue = ids(0)
+            cbOwnerName.SelectedValue = CInt(ids(0))
         End If
     End Sub
 
@@ -233,7 +233,7 @@ Public Class frmInfoCustomer
             tspbInfo.Value += 1
 
             '//履歴マスタへの記録
-            InsertMasterHistoryDB("顧客マスタ", CType(drs(0).Item("顧客ID"), Integer), GetIDfromName("作業", "変更"), "住所1", CType(drs(0).Item("住所1"), String))
+            InsertMasterHistoryDB("顧客マスタ", CType(drs(0).Item("顧客ID"), Integer), GetIDfromName("作業", "変更"), "住所1", Convert.ToString(drs(0).Item("住所1")))
 
             ResettspbInfo(ssStatus, "", 1)
         End If
@@ -272,7 +272,7 @@ Public Class frmInfoCustomer
             tspbInfo.Value += 1
 
             '//履歴マスタへの記録
-            InsertMasterHistoryDB("顧客マスタ", CType(drs(0).Item("顧客ID"), Integer), GetIDfromName("作業", "変更"), "住所2", CType(drs(0).Item("住所2"), String))
+            InsertMasterHistoryDB("顧客マスタ", CType(drs(0).Item("顧客ID"), Integer), GetIDfromName("作業", "変更"), "住所2", Convert.ToString(drs(0).Item("住所2")))
 
             ResettspbInfo(ssStatus, "", 1)
         End If
@@ -311,7 +311,7 @@ Public Class frmInfoCustomer
             tspbInfo.Value += 1
 
             '//履歴マスタへの記録
-            InsertMasterHistoryDB("顧客マスタ", CType(drs(0).Item("顧客ID"), Integer), GetIDfromName("作業", "変更"), "住所3", CType(drs(0).Item("住所3"), String))
+            InsertMasterHistoryDB("顧客マスタ", CType(drs(0).Item("顧客ID"), Integer), GetIDfromName("作業", "変更"), "住所3", Convert.ToString(drs(0).Item("住所3")))
 
             ResettspbInfo(ssStatus, "", 1)
         End If
@@ -350,7 +350,7 @@ Public Class frmInfoCustomer
             tspbInfo.Value += 1
 
             '//履歴マスタへの記録
-            InsertMasterHistoryDB("顧客マスタ", CType(drs(0).Item("顧客ID"), Integer), GetIDfromName("作業", "変更"), "TEL", CType(drs(0).Item("TEL"), String))
+            InsertMasterHistoryDB("顧客マスタ", CType(drs(0).Item("顧客ID"), Integer), GetIDfromName("作業", "変更"), "TEL", Convert.ToString(drs(0).Item("TEL")))
 
             ResettspbInfo(ssStatus, "", 1)
         End If
@@ -389,7 +389,7 @@ Public Class frmInfoCustomer
             tspbInfo.Value += 1
 
             '//履歴マスタへの記録
-            InsertMasterHistoryDB("顧客マスタ", CType(drs(0).Item("顧客ID"), Integer), GetIDfromName("作業", "変更"), "FAX", CType(drs(0).Item("FAX"), String))
+            InsertMasterHistoryDB("顧客マスタ", CType(drs(0).Item("顧客ID"), Integer), GetIDfromName("作業", "変更"), "FAX", Convert.ToString(drs(0).Item("FAX")))
 
             ResettspbInfo(ssStatus, "", 1)
         End If
@@ -632,7 +632,7 @@ Public Class frmInfoCustomer
         ' chosen shipper.
         If (drs.Count() <> 0) Then            '//未登録でない場合
             MessageBox.Show("入力された顧客名は既に登録されています。", "入力エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            txtEditCustomerCD.Select()
+            txtEditCustomerName.Select()
 
             Return True                             '//入力エラーありのフラグを返す
         End If

@@ -76,7 +76,7 @@ Public Class frmInfoGoods
             cbOwnerName.SelectedValue = -1
 
         Else
-            cbOwnerName.SelectedValue = row(0)
+            cbOwnerName.SelectedValue = CInt(row(0))
         End If
     End Sub
 
@@ -289,7 +289,7 @@ Public Class frmInfoGoods
         SQLModule.InsertMasterHistoryDB( _
             "商品マスタ", CType(dgr(0).Item("商品ID"), Integer), _
             CType(SQLModule.GetIDfromName("作業", "変更"), Integer), _
-            "商品CD", CType(dgr(0).Item("商品CD"), String) _
+            "商品CD", Convert.ToString(dgr(0).Item("商品CD")) _
         )
 
 
@@ -403,7 +403,7 @@ Public Class frmInfoGoods
         SQLModule.InsertMasterHistoryDB( _
             "商品マスタ", CType(dgr(0).Item("商品ID"), Integer), _
             CType(SQLModule.GetIDfromName("作業", "変更"), Integer), _
-            "重量", CType(dgr(0).Item("重量"), String) _
+            "重量", Convert.ToString(dgr(0).Item("重量")) _
         )
 
 
@@ -462,7 +462,7 @@ Public Class frmInfoGoods
         SQLModule.InsertMasterHistoryDB( _
             "商品マスタ", CType(dgr(0).Item("商品ID"), Integer), _
             CType(SQLModule.GetIDfromName("作業", "変更"), Integer), _
-            "才数", CType(dgr(0).Item("才数"), String) _
+            "才数", Convert.ToString(dgr(0).Item("才数")) _
         )
 
 

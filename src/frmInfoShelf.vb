@@ -318,7 +318,7 @@ Public Class frmInfoShelf
         drArr = DtTable.Select("棚名 = '" & txtEditShelfName.Text & "'")
         If Not drArr.Count = 0 Then
             MessageBox.Show("入力された棚名は既に登録されています。", "入力エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            txtEditShelfCD.Select()
+            txtEditShelfName.Select()
 
             Return True
         End If
