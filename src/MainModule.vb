@@ -320,6 +320,8 @@ Module MainModule
 
         Dim strShelfNumber = ""
 
+        ' 6桁に満たない商品CDからは取得しない
+        If strGoodsCD.Length < 6 Then Return strShelfNumber
         strShelfNumber = strGoodsCD.Substring(strGoodsCD.Length - 6, 5)
 
         Return strShelfNumber

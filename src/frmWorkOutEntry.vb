@@ -53,11 +53,11 @@ Public Class frmWorkOutEntry
                 ' 棚名 is the shelf name followed by the shelf number taken from the product code.
                 NewRow.Item("棚ID") = SetTableValue(GetShelfID(CInt(NewRow.Item("商品ID"))))
                 NewRow.Item("棚名") = GetNamefromID("棚", Convert.ToString(NewRow.Item("棚ID"))) & GetShelfNumber(Convert.ToString(NewRow.Item("商品CD")))
-                NewRow.Item("完了") = Rw.Item("完了")
+                NewRow.Item("完了") = False
                 Datas.Rows.Add(NewRow)
 
-                ' The source row from DefaultTable is passed, not NewRow.
-                Call InsertOutEntryHistoryDB(Rw)
+                ' NewRow is passed so that it receives the new 出庫履歴ID.
+                Call InsertOutEntryHistoryDB(NewRow)
             Next
             Call ResettspbInfo(Me.ssStatus, "", 1)
         End If
@@ -110,7 +110,7 @@ Public Class frmWorkOutEntry
             ' selection.
             Me.cbCustomerName.SelectedValue = -1
         Else
-            Me.cbCustomerName.SelectedValue = ID(0)
+            Me.cbCustomerName.SelectedValue = CInt(ID(0))
         End If
     End Sub
 
@@ -577,7 +577,7 @@ Public Class frmWorkOutEntry
 
 #Region " データベース発行処理 "
     ''' <summary>
-    ''' This writes only 商品ID, 登録日時 and ユーザーID for the grid's current row, found by 出庫履歴ID.
+    ''' This writes 商品ID, 数量, 登録日時 and ユーザーID for the grid's current row, found by 出庫履歴ID.
     ''' </summary>
     Private Sub UpdateDatabase()
         Dim Row() As DataRow
@@ -603,6 +603,8 @@ Public Class frmWorkOutEntry
                 strSql += "商品ID = " & _
                             GetDataString(GetstrValue(Row(0).Item("商品ID")), Table.Columns("商品ID").DataType) & _
                             ", "
+                strSql += "数量 = ?, "
+                Command.Parameters.AddWithValue("@数量", Row(0).Item("数量"))
                 ' The # delimiters mark a date literal in the Jet/ACE SQL this string is written
                 ' for.
                 strSql += "登録日時 = #" & strNow & "#, "   '2.5

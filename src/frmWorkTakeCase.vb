@@ -71,7 +71,7 @@ Public Class frmWorkTakeCase
 
 
         Else
-            Me.cbOwnerName.SelectedValue = strBuff(0)
+            Me.cbOwnerName.SelectedValue = CInt(strBuff(0))
 
         End If
     End Sub
@@ -197,16 +197,17 @@ Public Class frmWorkTakeCase
         For Each drBuff In Me.dgvView2.Rows
             Me.tspbInfo.Value += 1
 
+            ' Select also finds the component's rows of other cases, so 数量 is read from drBuff.
             datBuff = dtBuff.Select("対象商品ID = " & drBuff.Cells("対象商品ID").Value)
             datBuff(0)("在庫数") = datBuff(0)("在庫数") + drBuff.Cells("数量").Value
 
 
             UpdateDatabase(datBuff(0)("対象商品ID"), datBuff(0)("在庫数"))
 
-            int = InsertTransactionDB(strWorkNo, datBuff(0)("対象商品ID"), GetIDfromName("作業", "ケース解体"), datBuff(0)("数量"))
+            int = InsertTransactionDB(strWorkNo, datBuff(0)("対象商品ID"), GetIDfromName("作業", "ケース解体"), drBuff.Cells("数量").Value)
 
 
-            UpdateTransactionDB(datBuff(0)("数量"), int, strUserID, True)
+            UpdateTransactionDB(drBuff.Cells("数量").Value, int, strUserID, True)
 
         Next
 
@@ -299,10 +300,10 @@ Public Class frmWorkTakeCase
             UpdateDatabase(datBuff(0)("対象商品ID"), datBuff(0)("在庫数"))
 
             ' Components are logged as negative quantities and the case as +1.
-            int = InsertTransactionDB(strWorkNo, datBuff(0)("対象商品ID"), GetIDfromName("作業", "ケース生成"), datBuff(0)("数量") * -1)
+            int = InsertTransactionDB(strWorkNo, datBuff(0)("対象商品ID"), GetIDfromName("作業", "ケース生成"), drBuff.Cells("数量").Value * -1)
 
 
-            UpdateTransactionDB(datBuff(0)("数量") * -1, int, strUserID, True)
+            UpdateTransactionDB(drBuff.Cells("数量").Value * -1, int, strUserID, True)
 
         Next
 

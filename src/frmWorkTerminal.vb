@@ -247,8 +247,8 @@ Public Class frmWorkTerminal
                 ' テストの場合
             Else
 
-                ' Test rows are copied as they are, with no merge, no zero filtering and no
-                ' progress steps.
+                ' Test rows are copied with no merge, no zero filtering and no progress steps. A
+                ' re-imported line is not posted yet, so 完了 starts False.
                 For Each InRow As DataRow In DefaultTable.Rows
                     Dim NewRow As DataRow = dt.NewRow()
 
@@ -258,7 +258,7 @@ Public Class frmWorkTerminal
                     NewRow.Item("作業日時") = InRow.Item("作業日時")
                     NewRow.Item("商品CD") = InRow.Item("商品CD")
                     NewRow.Item("数量") = InRow.Item("数量")
-                    NewRow.Item("完了") = InRow.Item("完了")
+                    NewRow.Item("完了") = False
 
                     ' dtにデータを追加
                     dt.Rows.Add(NewRow)
@@ -777,7 +777,8 @@ CONTINUE_FOR:
             NewRow.Item("数量") = SetTableValue(txtEditCount.Text)
 
             NewRow.Item("棚ID") = SetTableValue(GetShelfID(CType(NewRow.Item("商品ID"), Integer)))
-            NewRow.Item("棚名") = GetNamefromID("棚", CType(NewRow.Item("棚ID"), String)) + GetShelfNumber(Convert.ToString(NewRow.Item("商品CD")))
+            NewRow.Item("棚名") = GetNamefromID("棚", Convert.ToString(NewRow.Item("棚ID"))) + GetShelfNumber(Convert.ToString(NewRow.Item("商品CD")))
+            NewRow.Item("完了") = False
 
             ' データテーブルに行を追記
             dt.Rows.Add(NewRow)
@@ -1266,9 +1267,10 @@ CONTINUE_FOR:
             strSQL += "作業CD = ?, "
             strSQL += "作業者CD = ?, "
             strSQL += "商品CD = ?, "
+            strSQL += "数量 = ?, "
             strSQL += "登録日時 = #" + dtNow + "#, "
-            ' 端末履歴DB holds codes rather than IDs. Only the three code columns, the time and the
-            ' user are written here.
+            ' 端末履歴DB holds codes rather than IDs. The three code columns, the quantity, the time
+            ' and the user are written here.
             strSQL += "ユーザーID = " + strUserID
             strSQL += " WHERE 端末履歴ID = ?"
 
@@ -1279,6 +1281,7 @@ CONTINUE_FOR:
             cm.Parameters.AddWithValue("@作業CD", Temp(0).Item("作業CD"))
             cm.Parameters.AddWithValue("@作業者CD", Temp(0).Item("作業者CD"))
             cm.Parameters.AddWithValue("@商品CD", Temp(0).Item("商品CD"))
+            cm.Parameters.AddWithValue("@数量", Temp(0).Item("数量"))
             cm.Parameters.AddWithValue("@端末履歴ID", Temp(0).Item("端末履歴ID"))
             cm.ExecuteNonQuery()
             cn.Close()
