@@ -243,8 +243,8 @@ Public Class frmMain
             strURL = "http://www.update-host.example/IM//IMUpdate.zip"             ' ファイルURL取得
             strFile = My.Computer.FileSystem.SpecialDirectories.Temp & "\IMUpdate.zip"  ' ファイル名取得
 
-            ' ファイルダウンロード
-            My.Computer.Network.DownloadFile(strURL, strFile, "", "", True, 60000, True, FileIO.UICancelOption.DoNothing)
+            ' ファイルダウンロード (Mono の進捗ダイアログは生成時に例外となるため、進捗は表示しない)
+            My.Computer.Network.DownloadFile(strURL, strFile, "", "", False, 60000, True, FileIO.UICancelOption.DoNothing)
 
             ZipOpen(strFile, My.Computer.FileSystem.SpecialDirectories.Temp & "\")
 
