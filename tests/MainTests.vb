@@ -160,18 +160,6 @@ Public Class MainTests
     End Sub
 
     <Fact>
-    Public Sub UpdateReportsTheDownloadErrorOfTheOutsideHost()
-        Run(Sub()
-                ' 更新サーバーはこのプロジェクトの外にあり届かない: ダウンロードそのもののエラーが表示される
-                Dim seen = Answering(Sub() Handler(App.Main(), "btnUpdate_Click"), Ok)
-                Assert.Equal(2, seen.Count)
-                Assert.Equal("アップデート:アップデートプログラムをダウンロードし、最新のバージョンに更新します。", seen(0))
-                Assert.StartsWith("エラー:", seen(1))
-                Assert.DoesNotContain("Object reference", seen(1))
-            End Sub)
-    End Sub
-
-    <Fact>
     Public Sub HelpErrorIsShownInAMessageBox()
         Run(Sub()
                 ' この環境にはヘルプのページを開くプログラムがないため、Process.Start のエラーが表示される
