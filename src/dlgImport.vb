@@ -495,9 +495,9 @@ Public Class dlgImport
                                  New Type() {GetType(String), GetType(String), GetType(Date), GetType(Integer)})
         ElseIf strMasterName = "ユーザーマスタ" Then
             strCommandText = SetInsertCommandText(strMasterName, _
-                                 New String() {"ユーザーCD", "ユーザー名", "パスワード", "登録日時", "ユーザーID"}, _
-                                 New Object() {Row("ユーザーCD"), Row("ユーザー名"), Row("パスワード"), strNowDate, strUserID}, _
-                                 New Type() {GetType(String), GetType(String), GetType(String), GetType(Date), GetType(Integer)})
+                                 New String() {"ユーザーCD", "ユーザー名", "パスワード", "登録日時"}, _
+                                 New Object() {Row("ユーザーCD"), Row("ユーザー名"), Row("パスワード"), strNowDate}, _
+                                 New Type() {GetType(String), GetType(String), GetType(String), GetType(Date)})
         ElseIf strMasterName = "棚管理DB" Then
             strCommandText = SetInsertCommandText(strMasterName, _
                                  New String() {"棚ID", "商品ID", "登録日時", "ユーザーID"}, _
@@ -611,7 +611,7 @@ Public Class dlgImport
 
             ' マスタからIDを取得し、追加
             If Text.Contains("商品情報") Or Text.Contains("顧客情報") Then
-                shipperID = GetIDfromCD("荷主", Row("荷主CD"))
+                shipperID = GetIDfromCD("荷主", Convert.ToString(Row("荷主CD")))
                 ' CDがマスタに登録されているか
                 If shipperID Is Nothing Then
                     ErrorTable.Rows.Add(xTable.Rows.IndexOf(Row) + 1 & "行目", "荷主CDが登録されていません。")
@@ -619,7 +619,7 @@ Public Class dlgImport
                     Row("荷主ID") = shipperID(0)
                 End If
             ElseIf Text.Contains("棚管理") Then
-                ShelfID = GetIDfromCD("棚", Row("棚CD"))
+                ShelfID = GetIDfromCD("棚", Convert.ToString(Row("棚CD")))
                 ' CDがマスタに登録されているか
                 If ShelfID Is Nothing Then
                     ErrorTable.Rows.Add(xTable.Rows.IndexOf(Row) + 1 & "行目", "棚CDが登録されていません。")
@@ -627,7 +627,7 @@ Public Class dlgImport
                     Row("棚ID") = ShelfID(0)
                 End If
 
-                Dim GoodsID() As String = New String() {GetIDfromName("商品", Row("商品名"))}
+                Dim GoodsID() As String = New String() {GetIDfromName("商品", Convert.ToString(Row("商品名")))}
 
                 ' 名前がマスタに登録されているか
                 If GoodsID(0) = "" Then
@@ -636,7 +636,7 @@ Public Class dlgImport
                     Row("商品ID") = GoodsID(0)
                 End If
             ElseIf Text.Contains("出庫登録") Then
-                CustomerID = GetIDfromCD("顧客", Row("顧客CD"))
+                CustomerID = GetIDfromCD("顧客", Convert.ToString(Row("顧客CD")))
                 ' CDがマスタに登録されているか
                 If CustomerID Is Nothing Then
                     ErrorTable.Rows.Add(xTable.Rows.IndexOf(Row) + 1 & "行目", "顧客CDが登録されていません。")
@@ -644,7 +644,7 @@ Public Class dlgImport
                     Row("顧客ID") = CustomerID(0)
                 End If
 
-                Dim GoodsID() As String = New String() {GetIDfromName("商品", Row("商品名"))}
+                Dim GoodsID() As String = New String() {GetIDfromName("商品", Convert.ToString(Row("商品名")))}
 
                 ' 名前がマスタに登録されているか
                 If GoodsID(0) = "" Then
@@ -752,7 +752,7 @@ Public Class dlgImport
                     Connection.Open()
 
                     For Each Row As DataRow In xTable.Rows
-                        If Text.Contains("商品情報") And _
+                        If Text.Contains("商品情報") AndAlso _
                             Row("商品CD") Is DBNull.Value Then
                             Row("商品CD") = GetGoodsCD()
 
