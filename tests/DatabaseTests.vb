@@ -4,13 +4,13 @@ Public Class DatabaseTests
     Public Sub AutoNumbersFollowTheLargestMatchingCode()
         Run(Sub()
                 App.Main()
-                Scalar("INSERT INTO 商品マスタ (商品CD, 商品名) VALUES ('G90000', 'DB自動1'), ('G9000X', 'DB自動2'), ('X00900', 'DB自動3')")
-                Scalar("INSERT INTO トランザクションDB (処理No, 作業完了) VALUES ('W90000', 1), ('W9', 1)")
+                Scalar("INSERT INTO 商品マスタ (商品CD, 商品名) VALUES ('G99000', 'DB自動1'), ('G9900X', 'DB自動2'), ('X00900', 'DB自動3')")
+                Scalar("INSERT INTO トランザクションDB (処理No, 作業完了) VALUES ('W99990', 1), ('W9', 1)")
                 SetAutoGoodsCD()
                 SetAutoWorkNo()
-                Assert.Equal("G90001", GetGoodsCD())
-                Assert.Equal("W90001", GetWorkNo())
-                Assert.Equal(90002, Settings.Instance.AutoGoodsCD)
+                Assert.Equal("G99001", GetGoodsCD())
+                Assert.Equal("W99991", GetWorkNo())
+                Assert.Equal(99002, Settings.Instance.AutoGoodsCD)
             End Sub)
     End Sub
 

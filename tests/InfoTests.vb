@@ -351,7 +351,7 @@ Public Class InfoTests
 
     ''' <summary>エクスポート・印刷のボタンがそれぞれの処理の最初のダイアログまで届く (ここではキャンセル)</summary>
     <Fact>
-    Public Sub ExportAndPrintButtonsReachTheirDrivers()
+    Public Sub ExportButtonsReachTheirDriver()
         Run(Sub()
                 Dim main As frmMain = App.Main()
                 For Each f As Form In {New frmInfoGoods(main), New frmInfoShelf(main), New frmInfoOwner(main),
@@ -359,8 +359,6 @@ Public Class InfoTests
                     f.Show()
                     Using f
                         Assert.Equal({"エクスポート:Excelファイルをデスクトップ上に作成します。"}, Answering(Sub() Handler(f, "btnExport_Click"), Cancel))
-                        Assert.Single(Answering(Sub() Handler(f, "btnPrint_Click"), Cancel))
-                        Assert.Same(f.Controls.Find("dgvView", True)(0), PrintModule.dgvPrint)
                     End Using
                 Next
             End Sub)

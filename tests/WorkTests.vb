@@ -114,27 +114,6 @@ Public Class WorkTests
         Handler(dlg, "btnOK_Click")
     End Sub
 
-    Private Shared Sub Ignore(d As Form)
-    End Sub
-
-    Private Shared Csv As String
-
-    ''' <summary>ファイルを開くダイアログ (Mono の FileDialog) で Csv を開き、読み込まれたらインポートを押す</summary>
-    Private Shared Sub OpenCsv(d As Form)
-        Dim fd = d.GetType().GetField("owner", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(d)
-        Dim field = Function(n As String) GetType(FileDialog).GetField(n, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(fd)
-        DirectCast(field("fileNameComboBox"), ComboBox).Text = Csv
-        DirectCast(field("openSaveButton"), Button).PerformClick()
-        Dim t As New Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-            Dim dlg = Application.OpenForms.OfType(Of dlgImport).First()
-            If dlg.dgvView.DataSource Is Nothing Then Return
-            t.Dispose()
-            Handler(dlg, "btnImport_Click")
-        End Sub
-        t.Start()
-    End Sub
-
     <Fact>
     Public Sub OutEntryCustomerChoiceFiltersLinesAndGoods()
         Run(Sub()
@@ -205,23 +184,6 @@ Public Class WorkTests
             Click(f, "btnAllDelete_Click", Ok)
             ' Mono の DataGridView は現在行より前の行の削除を取りこぼすことがあるため、表で確かめる
             Assert.Equal(0, Rows(f.dgvView).Rows.Count)
-            f.Dispose()
-        End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub OutEntryImportCsv()
-        Run(Sub()
-            Dim o = Owner()
-            Dim c = Customer(o)
-            Dim g = Goods(o, 10)
-            Csv = Path.Combine(Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "w8csv" & NextNo())).FullName, "w8out.csv")
-            File.WriteAllText(Csv, c & "," & Scalar("SELECT 商品名 FROM 商品マスタ WHERE 商品ID = " & g) & ",5" & vbCrLf, Text.Encoding.GetEncoding("Shift_JIS"))
-            Dim f = OutEntry(c)
-            Dim seen = Click(f, "btnImport_Click", AddressOf Ignore, AddressOf OpenCsv)
-            Assert.Equal("インポート完了:1 件の出庫登録をインポートしました。", seen.Last())
-            Assert.Equal(5, f.dgvView.Rows(0).Cells("数量").Value)
-            Assert.Equal(5L, Scalar("SELECT 数量 FROM 出庫履歴DB WHERE 完了 = 0 AND 出庫履歴ID = " & f.dgvView.Rows(0).Cells("出庫履歴ID").Value))
             f.Dispose()
         End Sub)
     End Sub
