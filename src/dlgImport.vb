@@ -43,7 +43,7 @@ Public Class dlgImport
     End Sub
 
     Private Sub dlgImport_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
-        Call OpenFile()
+        BeginInvoke(New MethodInvoker(AddressOf OpenFile))
     End Sub
 
     Private Sub dlgInport_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
@@ -719,13 +719,19 @@ Public Class dlgImport
                         If MasterRowsArray.Length = 1 Then
                             If Text.Contains("棚管理") Then
                                 Cn.Open()
+                                Command.CommandText = "SELECT 棚管理ID FROM 棚管理DB WHERE 商品ID = ?"
+                                Command.Parameters.AddWithValue("@GoodsID", Row("商品ID"))
+                                Dim ShelfManegerID As String = Convert.ToString(Command.ExecuteScalar())
+                                Command.Parameters.Clear()
                                 Command.CommandText = "DELETE FROM 棚管理DB WHERE 商品ID = " & Convert.ToString(Row("商品ID"))
                                 Command.ExecuteNonQuery()
                                 Cn.Close()
 
-                                Call InsertMasterHistoryDB(strMasterName, _
-                                                           Convert.ToString(Row("商品ID")), _
-                                                           GetIDfromName("作業", "削除"), "", "")
+                                If ShelfManegerID <> "" Then
+                                    Call InsertMasterHistoryDB(strMasterName, _
+                                                               ShelfManegerID, _
+                                                               GetIDfromName("作業", "削除"), "", "")
+                                End If
                             Else
                                 ErrorTable.Rows.Add(xTable.Rows.IndexOf(Row) + 1 & "行目", Column.ColumnName & " " & HitData & " は既に登録されています。")
                             End If

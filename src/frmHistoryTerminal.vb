@@ -112,7 +112,8 @@ Public Class frmHistoryTerminal
 
         ' HistoryTable must be set before Close, because closing shows the main form and disposes
         ' this one.
-        frm.HistoryTable = dtbImport
+        dtbImport.DefaultView.Sort = "作業日時, 端末履歴ID"
+        frm.HistoryTable = dtbImport.DefaultView.ToTable
         Me.Close()
         frm.tcMain.SelectedTab = frm.tpWork
         frm.btnWorkTerminal.PerformClick()

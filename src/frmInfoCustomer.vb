@@ -487,6 +487,7 @@ Public Class frmInfoCustomer
 
         '//DBのテーブルデータをDataGridViewに設定
         SetdgvView()
+        SetTableRowFilter()
     End Sub
 
     Private Sub btnExport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnExport.Click

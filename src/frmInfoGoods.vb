@@ -648,6 +648,7 @@ Public Class frmInfoGoods
 
         ' データグリッドビューを再描画
         SetdgvView()
+        SetTableRowFilter()
     End Sub
 
     ' エクスポートボタンクリックイベントハンドラ

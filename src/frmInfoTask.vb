@@ -174,6 +174,7 @@ Public Class frmInfoTask
         Dim dlg As New dlgImport(Me)
         dlg.ShowDialog(Me)
         SetdgvView()
+        dgvViewRowFilter()
     End Sub
 
     Private Sub btnExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExport.Click

@@ -98,7 +98,7 @@ Public Class frmMain
 
     Private Sub btnLogin_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnLogin.Click
         Dim strPassword As String = GetPasswordfromName(txtUserName.Text)
-        If txtPassword.Text <> strPassword Then
+        If txtPassword.Text <> strPassword OrElse GetIDfromName("ユーザー", txtUserName.Text) = "" Then
             System.Windows.Forms.MessageBox.Show("ユーザー名およびパスワードが正しくありません。", "ログインエラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             txtPassword.Select()
             If txtUserName.Text = "" Then

@@ -200,6 +200,9 @@ Public Class frmWorkTakeCase
             ' Select also finds the component's rows of other cases, so 数量 is read from drBuff.
             datBuff = dtBuff.Select("対象商品ID = " & drBuff.Cells("対象商品ID").Value)
             datBuff(0)("在庫数") = datBuff(0)("在庫数") + drBuff.Cells("数量").Value
+            For Each drSame As DataRow In datBuff
+                drSame("在庫数") = datBuff(0)("在庫数")
+            Next
 
 
             UpdateDatabase(datBuff(0)("対象商品ID"), datBuff(0)("在庫数"))
@@ -295,6 +298,9 @@ Public Class frmWorkTakeCase
             datBuff = dtBuff.Select("対象商品ID = " & drBuff.Cells("対象商品ID").Value)
             ' For example, stock 10 with 数量 4 becomes 6.
             datBuff(0)("在庫数") = datBuff(0)("在庫数") - drBuff.Cells("数量").Value
+            For Each drSame As DataRow In datBuff
+                drSame("在庫数") = datBuff(0)("在庫数")
+            Next
 
 
             UpdateDatabase(datBuff(0)("対象商品ID"), datBuff(0)("在庫数"))

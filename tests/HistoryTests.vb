@@ -177,7 +177,8 @@ Public Class HistoryTests
                 Assert.Equal({"端末取り込み", "確認", "ライセンスキー", "取り込み完了"}, seen.Select(Function(s) s.Split(":"c)(0)).ToArray())
                 Assert.True(f.IsDisposed AndAlso m2.IsDisposed)
                 Using w As frmWorkTerminal = Application.OpenForms.OfType(Of frmWorkTerminal).Single()
-                    Assert.Equal({"HTG401", "HTG402"}, Column(w.dgvView, "商品CD").OrderBy(Function(s) s).ToArray())
+                    ' 選んだ行は読み取った順 (作業日時) に渡る
+                    Assert.Equal({"HTG401", "HTG402"}, Column(w.dgvView, "商品CD"))
                     Assert.Null(m2.HistoryTable)
                 End Using
             End Sub)

@@ -8,18 +8,8 @@ Public Class ImportExportTests
     ''' 一覧が表示されたら取込ボタンを押す。more はその後に開くウィンドウへの答え。
     ''' </summary>
     Private Shared Function Import(ByVal screen As Form, ByVal csv As String, ByVal ParamArray more() As Action(Of Form)) As List(Of String)
-        Dim dir As String = Path.Combine(Path.GetTempPath(), "imp" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(dir)
-        Dim file As String = Path.Combine(dir, "data.csv")
-        System.IO.File.WriteAllText(file, csv, Text.Encoding.GetEncoding("Shift_JIS"))
         Dim dlg As dlgImport = Nothing
-        Dim answers As New List(Of Action(Of Form)) From {
-            Sub(f) dlg = CType(f, dlgImport),
-            Sub(f)
-                ' Mono のファイルダイアログ: ファイル名の欄に入力して「開く」
-                f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
-                CType(f.AcceptButton, Button).PerformClick()
-            End Sub}
+        Dim answers As New List(Of Action(Of Form)) From {Sub(f) dlg = CType(f, dlgImport), Pick("data.csv", csv)}
         answers.AddRange(more)
         Using t As New System.Windows.Forms.Timer With {.Interval = 50}
             AddHandler t.Tick, Sub()
@@ -30,6 +20,18 @@ Public Class ImportExportTests
             t.Start()
             Return Answering(Sub() Handler(screen, "btnImport_Click"), answers.ToArray())
         End Using
+    End Function
+
+    ''' <summary>csv を Shift_JIS で name に書き、Mono のファイルダイアログでファイル名の欄に入力して「開く」</summary>
+    Private Shared Function Pick(ByVal name As String, ByVal csv As String) As Action(Of Form)
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "imp" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        Dim file As String = Path.Combine(dir, name)
+        System.IO.File.WriteAllText(file, csv, Text.Encoding.GetEncoding("Shift_JIS"))
+        Return Sub(f)
+                   f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                   CType(f.AcceptButton, Button).PerformClick()
+               End Sub
     End Function
 
     ''' <summary>dlgSelectObject の一覧を「列1|列2」で rows に写して閉じる</summary>
@@ -49,10 +51,14 @@ Public Class ImportExportTests
     <Fact>
     Public Sub GoodsCsvIsImportedWithHistoryAndShown()
         Run(Sub()
+                App.Main()
                 Scalar("INSERT INTO 荷主マスタ (荷主CD, 荷主名) VALUES ('49001', '取込荷主')")
+                Scalar("INSERT INTO 荷主マスタ (荷主CD, 荷主名) VALUES ('49002', '他の荷主')")
+                Scalar("INSERT INTO 商品マスタ (商品CD, 商品名, 荷主ID) SELECT 'G49002', '他の荷主の商品', 荷主ID FROM 荷主マスタ WHERE 荷主CD = '49002'")
                 Dim ownerID As Long = CLng(Scalar("SELECT 荷主ID FROM 荷主マスタ WHERE 荷主CD = '49001'"))
                 Dim screen As New frmInfoGoods(App.Main())
                 screen.Show()
+                screen.cbOwnerName.SelectedValue = CInt(ownerID)
                 Dim codes As New List(Of String)
                 Dim seen = Import(screen, "M49001,G49001,""取込商品,甲"",1.5,2,49001" & vbCrLf & "M49002,,取込商品乙,,,49001" & vbCrLf, ListInto(codes))
                 Assert.Equal({"インポート - 商品情報:", "ファイルを開く:", "選択:"}, seen)
@@ -68,6 +74,47 @@ Public Class ImportExportTests
                 Assert.Equal(0L, Scalar("SELECT 在庫数 FROM 在庫管理DB WHERE 商品ID = " & id))
                 Assert.True(CLng(Scalar("SELECT COUNT(*) FROM 作業管理DB WHERE 商品ID = " & id)) > 0)
                 Assert.True(GridHas(screen.dgvView, "商品名", "取込商品,甲") AndAlso GridHas(screen.dgvView, "商品名", "取込商品乙"))
+                ' 取り込み後も一覧は選んだ荷主の商品だけ
+                Assert.All(screen.dgvView.Rows.Cast(Of DataGridViewRow), Sub(r) Assert.Equal(ownerID, CLng(r.Cells("荷主ID").Value)))
+                screen.Dispose()
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ImportCancelOrBadFileNameLeavesTheScreenOpenAndFiltered()
+        Run(Sub()
+                Dim screen As New frmInfoTask(App.Main())
+                screen.Show()
+                Dim count As Long = CLng(Scalar("SELECT COUNT(*) FROM 作業マスタ"))
+                Assert.Equal({"インポート - 作業情報:", "ファイルを開く:"}, Answering(Sub() Handler(screen, "btnImport_Click"), Sub(f) Return, Cancel))
+                Assert.Equal({"インポート - 作業情報:", "ファイルを開く:", "インポートエラー:インポートするファイルは、ファイル名が半角英数字である必要があります。"},
+                             Answering(Sub() Handler(screen, "btnImport_Click"), Sub(f) Return, Pick("棚データ.csv", "0301,取込作業" & vbCrLf)))
+                Assert.False(screen.IsDisposed)
+                Assert.Equal(count, Scalar("SELECT COUNT(*) FROM 作業マスタ"))
+                ' 一覧は 入庫作業 の絞り込みのまま
+                Assert.All(screen.dgvView.Rows.Cast(Of DataGridViewRow), Sub(r) Assert.StartsWith("0", CStr(r.Cells("作業CD").Value)))
+                screen.Dispose()
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ShelfCsvReplacesTheShelfAndHistoryNamesTheShelfRow()
+        Run(Sub()
+                App.Main()
+                Scalar("INSERT INTO 棚マスタ (棚CD, 棚名) VALUES ('4S001', '取込棚')")
+                Scalar("INSERT INTO 商品マスタ (商品CD, 商品名) VALUES ('G4S001', '棚取込商品甲')")
+                Scalar("INSERT INTO 商品マスタ (商品CD, 商品名) VALUES ('G4S002', '棚取込商品乙')")
+                Scalar("INSERT INTO 棚管理DB (棚ID, 商品ID) SELECT 棚ID, 商品ID FROM 棚マスタ, 商品マスタ WHERE 棚CD = '4S001' AND 商品名 = '棚取込商品甲'")
+                Dim old As Long = CLng(Scalar("SELECT MAX(棚管理ID) FROM 棚管理DB"))
+                Dim deletes As Long = CLng(Scalar("SELECT COUNT(*) FROM マスタ履歴 WHERE 対象DB = '棚管理DB' AND 作業名 = '削除'"))
+                Dim screen As New frmManegerShelf(App.Main())
+                screen.Show()
+                Assert.Contains("インポート完了:2 件の棚管理をインポートしました。", Import(screen, "4S001,棚取込商品甲" & vbCrLf & "4S001,棚取込商品乙" & vbCrLf))
+                ' 削除の履歴は消した棚管理の行を指し、棚のなかった商品には書かない
+                Assert.Equal(deletes + 1, Scalar("SELECT COUNT(*) FROM マスタ履歴 WHERE 対象DB = '棚管理DB' AND 作業名 = '削除'"))
+                Assert.Equal(1L, Scalar("SELECT COUNT(*) FROM マスタ履歴 WHERE 対象DB = '棚管理DB' AND 作業名 = '削除' AND 対象ID = " & old))
+                ' 消した行の ID は新しい行に使わない
+                Assert.Equal(2L, Scalar("SELECT COUNT(*) FROM 棚管理 WHERE 棚CD = '4S001' AND 棚管理ID > " & old))
                 screen.Dispose()
             End Sub)
     End Sub

@@ -33,6 +33,10 @@ Public Class MainTests
                 Dim seen = Answering(Sub() Login("管理者", "wrong"))
                 Assert.Contains("ログインエラー:ユーザー名およびパスワードが正しくありません。", seen)
                 Assert.Equal("", strUserID)
+                ' 空の欄、ない名前と空のパスワードも同じく断る
+                Assert.Equal({"ログインエラー:ユーザー名およびパスワードが正しくありません。"}, Answering(Sub() Login("", "")))
+                Assert.Equal({"ログインエラー:ユーザー名およびパスワードが正しくありません。"}, Answering(Sub() Login("いない人", "")))
+                Assert.Equal("", strUserID)
                 Login("管理者", AdminPassword)
                 Assert.Equal("1", strUserID)
                 Assert.Equal(logins + 1, Count("SELECT COUNT(*) FROM ログイン履歴 WHERE 作業名 = 'ログイン' AND ユーザーID = 1"))

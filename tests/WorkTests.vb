@@ -480,6 +480,12 @@ Public Class WorkTests
             ' 在庫のないケースは解体しない
             Assert.Equal(1, Click(f, "btnTakeCase_Click").Count)
             Assert.Equal({0}, Stocks(ids(3)))
+            ' 解体・生成で変わった中身の在庫数は、別のケースの行にも入る
+            f.dgvView1.CurrentCell = f.dgvView1.Rows(0).Cells("商品CD")
+            Assert.Equal("解体完了:ケースを生成し、在庫数を変更しました。", Click(f, "btnMakeCase_Click", Ok).Last())
+            Assert.Equal({3, 3, 3, 0}, Stocks(ids))
+            f.dgvView1.CurrentCell = f.dgvView1.Rows(1).Cells("商品CD")
+            Assert.EndsWith(" の在庫がありません。", Click(f, "btnMakeCase_Click").Single())
             f.Dispose()
         End Sub)
     End Sub
