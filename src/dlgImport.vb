@@ -718,11 +718,9 @@ Public Class dlgImport
 
                         If MasterRowsArray.Length = 1 Then
                             If Text.Contains("棚管理") Then
+                                ' 棚管理ビューの行は棚のない商品も含む (棚管理ID は空)
+                                Dim ShelfManegerID As String = Convert.ToString(MasterRowsArray(0)("棚管理ID"))
                                 Cn.Open()
-                                Command.CommandText = "SELECT 棚管理ID FROM 棚管理DB WHERE 商品ID = ?"
-                                Command.Parameters.AddWithValue("@GoodsID", Row("商品ID"))
-                                Dim ShelfManegerID As String = Convert.ToString(Command.ExecuteScalar())
-                                Command.Parameters.Clear()
                                 Command.CommandText = "DELETE FROM 棚管理DB WHERE 商品ID = " & Convert.ToString(Row("商品ID"))
                                 Command.ExecuteNonQuery()
                                 Cn.Close()
