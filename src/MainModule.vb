@@ -313,6 +313,26 @@ Module MainModule
     End Function
 
     ''' <summary>
+    ''' RowFilterのLIKE条件に埋め込む文字列をエスケープする
+    ''' </summary>
+    ''' <param name="value">検索文字列</param>
+    ''' <remarks>"5%'" は "5[%]''" になる</remarks>
+    Public Function EscapeLikeValue(ByVal value As String) As String
+        Dim sb As New System.Text.StringBuilder
+        For Each ch As Char In value
+            Select Case ch
+                Case "["c, "]"c, "*"c, "%"c
+                    sb.Append("[").Append(ch).Append("]")
+                Case "'"c
+                    sb.Append("''")
+                Case Else
+                    sb.Append(ch)
+            End Select
+        Next
+        Return sb.ToString
+    End Function
+
+    ''' <summary>
     ''' 商品CDの最後の1桁を除いた末尾5桁を取得する
     ''' </summary>
     ''' <param name="strGoodsCD">商品CD</param>
