@@ -214,10 +214,10 @@ Module MainModule
             If i <> 0 Then
                 strCommandText &= ", "
             End If
-            strCommandText &= strName(i) & " = " & GetDataString(strValue(i), strType(i))
+            strCommandText &= strName(i) & " = " & GetDataString(GetstrValue(strValue(i)), strType(i))
         Next
 
-        strCommandText &= " WHERE " & strName(strName.Length - 1) & " = " & GetDataString(strValue(strValue.Length - 1), strType(strType.Length - 1))
+        strCommandText &= " WHERE " & strName(strName.Length - 1) & " = " & GetDataString(GetstrValue(strValue(strValue.Length - 1)), strType(strType.Length - 1))
 
         Return strCommandText
 

@@ -413,7 +413,7 @@ Module SQLModule
                 For Each dgvc As DataGridViewColumn In dgv.Columns
                     If dgvc.Visible = False Then Continue For
                     If strHeader <> "" Then strHeader = strHeader & ", "
-                    strHeader = strHeader & dgvc.HeaderText & " String"
+                    strHeader = strHeader & "[" & dgvc.HeaderText & "] String"
                 Next
                 mCm.CommandText = "CREATE TABLE Sheet1 (" & strHeader & ")"
                 mCm.ExecuteNonQuery()

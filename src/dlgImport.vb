@@ -204,8 +204,8 @@ Public Class dlgImport
 
         ' ファイルが閉じている（誰も開いていない）か確認
         Try
-            ' 書き込みモード
-            Using f As System.IO.FileStream = System.IO.File.OpenWrite(xFilePath & "\" & xFileName)
+            ' 読み取り専用で、ほかに開いている者がなければ開ける (読み取り専用のファイルも取り込める)
+            Using f As System.IO.FileStream = System.IO.File.Open(xFilePath & "\" & xFileName, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.None)
 
             End Using
         Catch ex As Exception
@@ -248,6 +248,7 @@ Public Class dlgImport
             MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             EndFlag = True
             Me.Close()
+            Exit Sub
         Finally
             ' Schema情報削除
             Call DeleteSchema()
@@ -718,6 +719,8 @@ Public Class dlgImport
 
                         If MasterRowsArray.Length = 1 Then
                             If Text.Contains("棚管理") Then
+                                ' ファイル内の重複で取り込みが止まるときは、登録済みの棚を消さない
+                                If ErrorTable.Rows.Count <> 0 Then Continue For
                                 ' 棚管理ビューの行は棚のない商品も含む (棚管理ID は空)
                                 Dim ShelfManegerID As String = Convert.ToString(MasterRowsArray(0)("棚管理ID"))
                                 Cn.Open()

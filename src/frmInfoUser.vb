@@ -196,7 +196,7 @@ Public Class frmInfoUser
 
         ' 更新
         tspbInfo.Value += 1
-        Call UpdateDatabase()
+        Call UpdateDatabase(drs)
         tspbInfo.Value += 1
 
         ' 履歴テーブルの更新
@@ -246,7 +246,7 @@ Public Class frmInfoUser
 
         ' 更新
         tspbInfo.Value += 1
-        Call UpdateDatabase()
+        Call UpdateDatabase(drs)
         tspbInfo.Value += 1
 
         ' 履歴テーブルの更新
@@ -296,11 +296,11 @@ Public Class frmInfoUser
 
         ' 更新
         tspbInfo.Value += 1
-        Call UpdateDatabase()
+        Call UpdateDatabase(drs)
         tspbInfo.Value += 1
 
         ' 履歴テーブルの更新
-        Call InsertMasterHistoryDB("ユーザーマスタ", CInt(drs(0)("ユーザーID")), CInt(GetIDfromName("作業", "変更")), "パスワード", CStr(drs(0)("パスワード")))
+        Call InsertMasterHistoryDB("ユーザーマスタ", CInt(drs(0)("ユーザーID")), CInt(GetIDfromName("作業", "変更")), "パスワード", "")
 
         ' ステータスバーのリセット
         Call ResettspbInfo(ssStatus, "", 1)
@@ -652,27 +652,12 @@ Public Class frmInfoUser
     ' 備考:
     '----------------------------------------
     '
-    Private Sub UpdateDatabase()
+    Private Sub UpdateDatabase(ByVal drs As System.Data.DataRow())
 
-        ' 変数名:drs
-        ' 機能:DataRow()
-        ' 備考:更新対象
-        Dim drs As System.Data.DataRow()
-
-        ' 変数名:dt
-        ' 機能:DataTable
-        ' 備考:
-        Dim dt As System.Data.DataTable
-
+        ' drs は呼び出し元が変更した行 (並べ替えや絞り込みで一覧の現在行が動いても、その行を書く)
         If dgvView.DataSource Is Nothing Then
             Exit Sub
-        ElseIf dgvView.CurrentRow Is Nothing Then
-            Exit Sub
         End If
-
-        ' ユーザー情報テーブルは重複データはないはず
-        dt = CType(dgvView.DataSource, DataTable)
-        drs = dt.Select("ユーザーID = " & Convert.ToString(dgvView.CurrentRow.Cells("ユーザーID").Value))
 
         Using cn As New System.Data.OleDb.OleDbConnection(Provider)
             Using cmd As System.Data.OleDb.OleDbCommand = cn.CreateCommand()

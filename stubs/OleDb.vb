@@ -398,7 +398,7 @@ Namespace Global.System.Data.OleDb
                 Dim header As NPOI.SS.UserModel.IRow = sheet.CreateRow(0)
                 Dim cols() As String = m.Groups("c").Value.Split(","c)
                 For i As Integer = 0 To cols.Length - 1
-                    header.CreateCell(i).SetCellValue(Regex.Replace(cols(i).Trim(), "\s+\w+$", ""))
+                    header.CreateCell(i).SetCellValue(Regex.Replace(cols(i).Trim(), "\s+\w+$", "").Trim("["c, "]"c))
                 Next
                 Return 0
             End If

@@ -35,6 +35,11 @@ Public Class DatabaseTests
                 Assert.True(CBool(done.Rows(0)("作業完了")))
                 Assert.InRange(CDate(done.Rows(0)("作業日時")), Now.AddMinutes(-1), Now.AddMinutes(1))
                 Assert.Equal("00000", done.Rows(0)("作業者CD"))
+                ' 未完了に戻すと作業日時・作業者は空になる
+                UpdateTransactionDB(4, id, 1, False)
+                Dim reopened As DataTable = GetTransactionDB(goodsID, "1")
+                Assert.Equal(4, reopened.Rows(0)("数量"))
+                Assert.True(IsDBNull(reopened.Rows(0)("作業日時")) AndAlso IsDBNull(reopened.Rows(0)("作業者ID")))
             End Sub)
     End Sub
 

@@ -115,6 +115,11 @@ Public Class ImportExportTests
                 Assert.Equal(1L, Scalar("SELECT COUNT(*) FROM マスタ履歴 WHERE 対象DB = '棚管理DB' AND 作業名 = '削除' AND 対象ID = " & old))
                 ' 消した行の ID は新しい行に使わない
                 Assert.Equal(2L, Scalar("SELECT COUNT(*) FROM 棚管理 WHERE 棚CD = '4S001' AND 棚管理ID > " & old))
+                ' ファイル内の重複で止まる取り込みは、登録済みの棚を消さない
+                Dim errors As New List(Of String)
+                Import(screen, "4S001,棚取込商品甲" & vbCrLf & "4S001,棚取込商品甲" & vbCrLf, ListInto(errors))
+                Assert.NotEmpty(errors)
+                Assert.Equal(2L, Scalar("SELECT COUNT(*) FROM 棚管理 WHERE 棚CD = '4S001' AND 棚管理ID > " & old))
                 screen.Dispose()
             End Sub)
     End Sub

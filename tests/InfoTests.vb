@@ -244,11 +244,15 @@ Public Class InfoTests
                     Assert.Empty(Leave(f, f.txtEditUserName, "ユーザーテストA改"))
                     Assert.Empty(Leave(f, f.txtEditPassword, "pass3"))
                     Assert.Equal("86503|ユーザーテストA改|pass3", Fields("ユーザーマスタ", "ユーザーCD,ユーザー名,パスワード", "ユーザーID = " & id.ToString()))
-                    Assert.Equal("追加:=,変更:ユーザーCD=86503,変更:ユーザー名=ユーザーテストA改,変更:パスワード=pass3", History("ユーザーマスタ", id))
+                    ' 履歴にパスワードの値は残さない
+                    Assert.Equal("追加:=,変更:ユーザーCD=86503,変更:ユーザー名=ユーザーテストA改,変更:パスワード=", History("ユーザーマスタ", id))
                     f.txtSearchUserCD.Text = "8650"
                     Assert.Equal(2, f.dgvView.Rows.Count)
                     f.txtSearchUserName.Text = "A改"
                     Assert.Equal(1, f.dgvView.Rows.Count)
+                    ' 絞り込みから外れる変更も、その行に書く
+                    Assert.Empty(Leave(f, f.txtEditUserName, "ユーザーテストC"))
+                    Assert.Equal("86503|ユーザーテストC", Fields("ユーザーマスタ", "ユーザーCD,ユーザー名", "ユーザーID = " & id.ToString()))
                 End Using
             End Sub)
     End Sub
