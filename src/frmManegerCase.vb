@@ -623,20 +623,20 @@ Public Class frmManegerCase
             ' The label's text is used as the column name, so renaming a label changes which
             ' column is searched.
             strFilter &= " AND " & lblSearchManegerCD1.Text & " LIKE '%" & _
-                txtSearchManegerCD1.Text & "%'"
+                EscapeLikeValue(txtSearchManegerCD1.Text) & "%'"
         End If
         If CBool(txtSearchGoodsCD1.Text = "") = False Then
             ' strFilter always starts with the 荷主ID condition, so this test always passes.
             If CBool(strFilter = "") = False Then
                 strFilter &= " AND "
             End If
-            strFilter &= lblSearchGoodsCD1.Text & " LIKE '%" & txtSearchGoodsCD1.Text & "%'"
+            strFilter &= lblSearchGoodsCD1.Text & " LIKE '%" & EscapeLikeValue(txtSearchGoodsCD1.Text) & "%'"
         End If
         If CBool(txtSearchGoodsName1.Text = "") = False Then
             If CBool(strFilter = "") = False Then
                 strFilter &= " AND "
             End If
-            strFilter &= lblSearchGoodsName1.Text & " LIKE '%" & txtSearchGoodsName1.Text & "%'"
+            strFilter &= lblSearchGoodsName1.Text & " LIKE '%" & EscapeLikeValue(txtSearchGoodsName1.Text) & "%'"
         End If
 
         dt.DefaultView.RowFilter = strFilter
@@ -665,19 +665,19 @@ Public Class frmManegerCase
                 strFilter &= " AND "
             End If
             strFilter &= lblSearchManegerCD2.Text & " LIKE '%" & _
-                txtSearchManegerCD2.Text & "%'"
+                EscapeLikeValue(txtSearchManegerCD2.Text) & "%'"
         End If
         If CBool(txtSearchGoodsCD2.Text = "") = False Then
             If CBool(strFilter = "") = False Then
                 strFilter &= " AND "
             End If
-            strFilter &= lblSearchGoodsCD2.Text & " LIKE '%" & txtSearchGoodsCD2.Text & "%'"
+            strFilter &= lblSearchGoodsCD2.Text & " LIKE '%" & EscapeLikeValue(txtSearchGoodsCD2.Text) & "%'"
         End If
         If CBool(txtSearchGoodsName2.Text = "") = False Then
             If CBool(strFilter = "") = False Then
                 strFilter &= " AND "
             End If
-            strFilter &= lblSearchGoodsName2.Text & " LIKE '%" & txtSearchGoodsName2.Text & "%'"
+            strFilter &= lblSearchGoodsName2.Text & " LIKE '%" & EscapeLikeValue(txtSearchGoodsName2.Text) & "%'"
         End If
 
         dt.DefaultView.RowFilter = strFilter

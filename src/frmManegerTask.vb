@@ -387,18 +387,19 @@ Public Class frmManegerTask
         If Me.txtSearchManegerCD.Text <> "" Then
             If strFilter <> "" Then strFilter &= " AND "
             ' The label texts are used as the filter column names, so each label must match a
-            ' column of the pivot table. Quotes are doubled to keep the literal closed.
-            strFilter &= Me.lblSearchManegerCD.Text & " LIKE '%" & Me.txtSearchManegerCD.Text.Replace("'", "''") & "%'"
+            ' column of the pivot table. EscapeLikeValue makes quotes, brackets and wildcards
+            ' match literally.
+            strFilter &= Me.lblSearchManegerCD.Text & " LIKE '%" & MainModule.EscapeLikeValue(Me.txtSearchManegerCD.Text) & "%'"
         End If
 
         If Me.txtSearchGoodsCD.Text <> "" Then
             If strFilter <> "" Then strFilter &= " AND "
-            strFilter &= Me.lblSearchGoodsCD.Text & " LIKE '%" & Me.txtSearchGoodsCD.Text.Replace("'", "''") & "%'"
+            strFilter &= Me.lblSearchGoodsCD.Text & " LIKE '%" & MainModule.EscapeLikeValue(Me.txtSearchGoodsCD.Text) & "%'"
         End If
 
         If Me.txtSearchGoodsName.Text <> "" Then
             If strFilter <> "" Then strFilter &= " AND "
-            strFilter &= Me.lblSearchGoodsName.Text & " LIKE '%" & Me.txtSearchGoodsName.Text.Replace("'", "''") & "%'"
+            strFilter &= Me.lblSearchGoodsName.Text & " LIKE '%" & MainModule.EscapeLikeValue(Me.txtSearchGoodsName.Text) & "%'"
         End If
 
         dtView.DefaultView.RowFilter = strFilter

@@ -202,6 +202,23 @@ Public Class ManegerTests
             End Sub)
     End Sub
 
+    <Fact>
+    Public Sub CaseSearchTakesQuotesBracketsAndWildcardsLiterally()
+        Run(Sub()
+                Dim no As String = NextNo()
+                Dim owner As Integer = NewOwner("71" & no)
+                Dim box As Integer = NewGoods("C'" & no, owner), part As Integer = NewGoods("P'[%*]" & no, owner)
+                NewContent(box, part, 1)
+                NewContent(box, NewGoods("P" & no, owner), 1)
+                Using f As frmManegerCase = OpenCase("71" & no, box)
+                    f.txtSearchGoodsName1.Text = "C'"
+                    Assert.Equal({CStr(box)}, Values(f.dgvView1, "商品ID"))
+                    f.txtSearchGoodsName2.Text = "P'[%*"
+                    Assert.Equal({CStr(part)}, Values(f.dgvView2, "対象商品ID"))
+                End Using
+            End Sub)
+    End Sub
+
     ' ==== 作業管理 ====
 
     ''' <summary>倉庫作業 (作業CD 0xxx) を足す (ほかのテストの商品に付かないよう DropTask で消す)</summary>
@@ -325,6 +342,20 @@ Public Class ManegerTests
                     Assert.True(chk.Checked)
                     Assert.Empty(Answering(Sub() Handler(f, "dgvView_ColumnHeaderMouseClick", HeaderClick(f, "入庫"))))
                     Assert.Equal(FourTasks, Tasks(g))
+                End Using
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TaskSearchTakesBracketsAndWildcardsLiterally()
+        Run(Sub()
+                Dim no As String = NextNo()
+                Dim owner As Integer = NewOwner("72" & no)
+                Dim g As Integer = NewGoods("[5%*]" & no, owner)
+                NewGoods("5" & no, owner)
+                Using f As frmManegerTask = OpenTask("72" & no)
+                    f.txtSearchGoodsName.Text = "[5%*"
+                    Assert.Equal({CStr(g)}, Values(f.dgvView, "商品ID"))
                 End Using
             End Sub)
     End Sub
