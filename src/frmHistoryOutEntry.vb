@@ -63,10 +63,11 @@ Public Class frmHistoryOutEntry
         ' For example, "作業完了のみ表示" becomes "作業完了" and "すべて表示" becomes "すべて".
         dgvView.SubTitle = cbFinishCheck.Text.Replace("表示", "").Replace("のみ", "")
         dgvPrint = dgvView
-        Dim dlg As New dlgPreview
+        Using dlg As New dlgPreview
 
-        If PrintModule.CheckPrinter = False Then Exit Sub
-        dlg.ShowDialog()
+            If PrintModule.CheckPrinter = False Then Exit Sub
+            dlg.ShowDialog()
+        End Using
     End Sub
 
     Private Sub btnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click

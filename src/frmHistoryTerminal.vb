@@ -68,9 +68,10 @@ Public Class frmHistoryTerminal
         ' "作業完了のみ表示" becomes "作業完了", and "すべて表示" becomes "すべて".
         dgvView.SubTitle = cbFinishCheck.Text.Replace("表示", "").Replace("のみ", "")
         dgvPrint = dgvView
-        Dim dp As dlgPreview = New dlgPreview()
-        If Not CheckPrinter() Then Exit Sub
-        dp.ShowDialog()
+        Using dp As dlgPreview = New dlgPreview()
+            If Not CheckPrinter() Then Exit Sub
+            dp.ShowDialog()
+        End Using
     End Sub
 
     Private Sub btnPrint_Click(sender As System.Object, e As System.EventArgs) Handles btnPrint.Click

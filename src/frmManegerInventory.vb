@@ -208,8 +208,9 @@ Public Class frmManegerInventory
     Private Sub btnPreview_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPreview.Click
         Me.dgvView.SubTitle = Me.cbTargetName.Text
         dgvPrint = Me.dgvView
-        Dim dlg As New dlgPreview
-        If CheckPrinter() Then dlg.ShowDialog()
+        Using dlg As New dlgPreview
+            If CheckPrinter() Then dlg.ShowDialog()
+        End Using
     End Sub
 
     Private Sub btnPrint_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPrint.Click

@@ -253,13 +253,14 @@ Public Class frmManegerShelf
         dgvPrint = dgvView
 
         'プレビューダイアログ生成
-        Dim PrintPreview As New dlgPreview
+        Using PrintPreview As New dlgPreview
 
-        'プリンターチェック
-        If CheckPrinter() = False Then Exit Sub
+            'プリンターチェック
+            If CheckPrinter() = False Then Exit Sub
 
-        ' 印刷プレビューダイアログを表示する
-        PrintPreview.ShowDialog()
+            ' 印刷プレビューダイアログを表示する
+            PrintPreview.ShowDialog()
+        End Using
 
 
     End Sub

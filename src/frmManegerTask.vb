@@ -134,9 +134,10 @@ Public Class frmManegerTask
         Me.dgvView.SubTitle = Me.cbOwnerName.Text
         PrintModule.dgvPrint = CType(Me.dgvView, DataGridViewEX)
 
-        Dim dlg As New dlgPreview
-        If PrintModule.CheckPrinter() = False Then Exit Sub
-        dlg.ShowDialog()
+        Using dlg As New dlgPreview
+            If PrintModule.CheckPrinter() = False Then Exit Sub
+            dlg.ShowDialog()
+        End Using
     End Sub
 
     Private Sub btnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click

@@ -39,10 +39,11 @@ Public Class frmWorkCondition
     Private Sub btnPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPreview.Click
         ' The print module uses the grid in dgvPrint, so it is set before each preview or print.
         PrintModule.dgvPrint = Me.dgvView
-        Dim dlg As New dlgPreview
-        If PrintModule.CheckPrinter = True Then
-            dlg.ShowDialog()
-        End If
+        Using dlg As New dlgPreview
+            If PrintModule.CheckPrinter = True Then
+                dlg.ShowDialog()
+            End If
+        End Using
     End Sub
 
     Private Sub btnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
