@@ -226,8 +226,10 @@ Public Class frmManegerShelf
 
         dlg.ShowDialog(Me)
 
-        ' The grid is reloaded after the dialog closes so that imported rows appear.
+        ' The grid is reloaded after the dialog closes so that imported rows appear, and the
+        ' search boxes' filter is applied to the new table.
         SetdgvView()
+        txtSearch_TextChanged(sender, e)
 
 
     End Sub
