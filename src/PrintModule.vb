@@ -28,6 +28,10 @@ Module PrintModule
     ''' Defaults to True, so any rendering outside Print is treated as preview.
     ''' </summary>
     Public PreviewFlag As Boolean = True
+    ''' <summary>
+    ''' Set once the margin warning has been shown, so a print job asks only once.
+    ''' </summary>
+    Public MarginAsked As Boolean
     Public dgvPrint As DataGridViewEX
 
     ''' <summary>
@@ -92,20 +96,26 @@ Module PrintModule
 
     Public Function GetFont(ByVal e As System.Drawing.Printing.PrintPageEventArgs, ByVal pString As String, ByVal strFont As Font, ByVal Rect As RectangleF) As Font
         Dim printFont As Font = strFont
+        Dim oldFont As Font
         ' Shrinks the font in 0.1 pt steps, first until the text fits the width, then the height.
-        ' If the text already fits, strFont itself is returned.
+        ' If the text already fits, strFont itself is returned. Each step disposes the font it
+        ' replaces, except strFont.
         While (Rect.Width < e.Graphics.MeasureString(pString, printFont).Width)
             ' Stops shrinking before the size would go below zero.
             If printFont.Size - 0.1 < 0 Then
                 Exit While
             End If
+            oldFont = printFont
             printFont = New Font(printFont.Name, printFont.Size - 0.1)
+            If oldFont IsNot strFont Then oldFont.Dispose()
         End While
         While (Rect.Height < e.Graphics.MeasureString(pString, printFont).Height)
             If printFont.Size - 0.1 < 0 Then
                 Exit While
             End If
+            oldFont = printFont
             printFont = New Font(printFont.Name, printFont.Size - 0.1)
+            If oldFont IsNot strFont Then oldFont.Dispose()
         End While
         Return printFont
     End Function
@@ -142,11 +152,12 @@ Module PrintModule
         ' hundredths of an inch. Dividing by 0.254 converts, e.g. 4 mm / 0.254 = 15.7, which
         ' becomes 16. The right and bottom checks compare against the width of the right or bottom
         ' margin, not its coordinate.
-        If PreviewFlag = False And _
+        If PreviewFlag = False And MarginAsked = False And _
            (CInt(prn.Left / 0.254) > e.MarginBounds.Left Or _
             CInt(prn.Right / 0.254) > e.PageBounds.Width - e.MarginBounds.Right Or _
             CInt(prn.Top / 0.254) > e.MarginBounds.Top Or _
             CInt(prn.Bottom / 0.254) > e.PageBounds.Height - e.MarginBounds.Bottom) Then
+            MarginAsked = True
             If MessageBox.Show("余白が印刷可能なページ範囲外に設定されています。印刷を継続しますか？", "印刷確認", MessageBoxButtons.YesNo, MessageBoxIcon.Information) = DialogResult.No Then
                 ' Answering No cancels the whole print job, not just this page.
                 e.Cancel = True
@@ -368,6 +379,7 @@ Module PrintModule
         If printer.ShowDialog() = DialogResult.OK Then
             PreviewFlag = False
             FontTextFontSize = 0
+            MarginAsked = False
             If printer.PrinterSettings.PrintRange = Printing.PrintRange.AllPages Then
                 CurrentPage = 1
             Else
@@ -376,9 +388,12 @@ Module PrintModule
                 CurrentPage = printer.PrinterSettings.FromPage
             End If
             ' Print returns only after all pages are produced, so preview mode is restored after
-            ' the job ends.
-            pdDocument.Print()
-            PreviewFlag = True
+            ' the job ends, also when the job fails.
+            Try
+                pdDocument.Print()
+            Finally
+                PreviewFlag = True
+            End Try
         End If
         printer.Dispose()
     End Sub
