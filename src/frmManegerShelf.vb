@@ -226,8 +226,10 @@ Public Class frmManegerShelf
 
         dlg.ShowDialog(Me)
 
-        ' The grid is reloaded after the dialog closes so that imported rows appear.
+        ' The grid is reloaded after the dialog closes so that imported rows appear, and the
+        ' search boxes' filter is applied to the new table.
         SetdgvView()
+        txtSearch_TextChanged(sender, e)
 
 
     End Sub
@@ -253,13 +255,14 @@ Public Class frmManegerShelf
         dgvPrint = dgvView
 
         'プレビューダイアログ生成
-        Dim PrintPreview As New dlgPreview
+        Using PrintPreview As New dlgPreview
 
-        'プリンターチェック
-        If CheckPrinter() = False Then Exit Sub
+            'プリンターチェック
+            If CheckPrinter() = False Then Exit Sub
 
-        ' 印刷プレビューダイアログを表示する
-        PrintPreview.ShowDialog()
+            ' 印刷プレビューダイアログを表示する
+            PrintPreview.ShowDialog()
+        End Using
 
 
     End Sub
