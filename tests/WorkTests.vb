@@ -429,6 +429,8 @@ Public Class WorkTests
             Assert.Equal(2, f.dgvView2.Rows.Count)
             f.txtSearchGoodsName.Text = "存在しない"
             Assert.Equal(0, f.dgvView1.Rows.Count)
+            f.txtSearchGoodsName.Text = "存在しない[%"
+            Assert.Equal(0, f.dgvView1.Rows.Count)
             Handler(f, "btnClear_Click")
             f.txtSearchGoodsCD.Text = GoodsCD(ids(3))
             Assert.Equal(1, f.dgvView1.Rows.Count)
@@ -459,6 +461,11 @@ Public Class WorkTests
             Assert.Equal("解体完了:ケースを生成し、在庫数を変更しました。", Click(f, "btnMakeCase_Click", Ok).Last())
             Assert.Equal({3, 4, 3, 1}, Stocks(ids))
             Assert.Equal("1,-6,-2", CaseTransactions("ケース生成", ids))
+            ' 二つのケースに入る中身は、選んだケースの数量で記録する
+            f.dgvView1.CurrentCell = f.dgvView1.Rows(1).Cells("商品CD")
+            Click(f, "btnMakeCase_Click", Ok)
+            Assert.Equal({3, 0, 3, 2}, Stocks(ids))
+            Assert.Equal("1,-6,-2,1,-4", CaseTransactions("ケース生成", ids))
             f.Dispose()
         End Sub)
     End Sub
