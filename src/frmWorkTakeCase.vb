@@ -463,17 +463,17 @@ Public Class frmWorkTakeCase
         If Me.txtSearchManegerCD.Text <> "" Then
             If strMessage <> "" Then strMessage = strMessage & " AND "
             ' The label text serves as the column name, so the label must match a column of the
-            ' case view. Single quotes are doubled to fit the filter string syntax.
-            strMessage = strMessage & Me.lblSearchManegerCD.Text & " LIKE '%" & Replace(Me.txtSearchManegerCD.Text, "'", "''") & "%'"
+            ' case view. EscapeLikeValue makes the text match literally in the filter string.
+            strMessage = strMessage & Me.lblSearchManegerCD.Text & " LIKE '%" & EscapeLikeValue(Me.txtSearchManegerCD.Text) & "%'"
         End If
 
         If Me.txtSearchGoodsCD.Text <> "" Then
             If strMessage <> "" Then strMessage = strMessage & " AND "
-            strMessage = strMessage & Me.lblSearchGoodsCD.Text & " LIKE '%" & Replace(Me.txtSearchGoodsCD.Text, "'", "''") & "%'"
+            strMessage = strMessage & Me.lblSearchGoodsCD.Text & " LIKE '%" & EscapeLikeValue(Me.txtSearchGoodsCD.Text) & "%'"
         End If
         If Me.txtSearchGoodsName.Text <> "" Then
             If strMessage <> "" Then strMessage = strMessage & " AND "
-            strMessage = strMessage & Me.lblSearchGoodsName.Text & " LIKE '%" & Replace(Me.txtSearchGoodsName.Text, "'", "''") & "%'"
+            strMessage = strMessage & Me.lblSearchGoodsName.Text & " LIKE '%" & EscapeLikeValue(Me.txtSearchGoodsName.Text) & "%'"
         End If
 
         dtBuff.DefaultView.RowFilter = strMessage
