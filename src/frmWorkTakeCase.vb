@@ -494,11 +494,8 @@ Public Class frmWorkTakeCase
         Dim dtm As Date
 
 
-        ' Nothing is written when dgvView2 has no data or no current row, and the caller is not
-        ' told.
+        ' Nothing is written when dgvView2 has no data, and the caller is not told.
         If Me.dgvView2.DataSource Is Nothing Then
-            Exit Sub
-        ElseIf Me.dgvView2.CurrentRow Is Nothing Then
             Exit Sub
         End If
 
