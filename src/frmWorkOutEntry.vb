@@ -386,6 +386,7 @@ Public Class frmWorkOutEntry
 
         ' The preview opens only when CheckPrinter returns True.
         If CheckPrinter() Then Call Dlg.ShowDialog()
+        Dlg.Dispose()
 
     End Sub
 
