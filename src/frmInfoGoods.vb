@@ -971,22 +971,22 @@ Public Class frmInfoGoods
         If txtSearchManegerCD.Text <> "" Then
             If strFilter <> "" Then strFilter &= " AND "
             ' The label text is used as the column name in the filter, so renaming a search label
-            ' breaks the filter. Single quotes are doubled so the typed text stays inside the LIKE
-            ' literal, and the % on each side makes it a substring match.
+            ' breaks the filter. EscapeLikeValue keeps quotes and wildcard characters of the typed
+            ' text inside the LIKE literal, and the % on each side makes it a substring match.
             strFilter &= lblSearchManegerCD.Text & " LIKE '%" & _
-                            txtSearchManegerCD.Text.Replace("'", "''") & "%'"
+                            EscapeLikeValue(txtSearchManegerCD.Text) & "%'"
         End If
 
         If txtSearchGoodsCD.Text <> "" Then
             If strFilter <> "" Then strFilter &= " AND "
             strFilter &= lblSearchGoodsCD.Text & " LIKE '%" & _
-                            txtSearchGoodsCD.Text.Replace("'", "''") & "%'"
+                            EscapeLikeValue(txtSearchGoodsCD.Text) & "%'"
         End If
 
         If txtSearchGoodsName.Text <> "" Then
             If strFilter <> "" Then strFilter &= " AND "
             strFilter &= lblSearchGoodsName.Text & " LIKE '%" & _
-                            txtSearchGoodsName.Text.Replace("'", "''") & "%'"
+                            EscapeLikeValue(txtSearchGoodsName.Text) & "%'"
         End If
 
         dt.DefaultView.RowFilter = strFilter

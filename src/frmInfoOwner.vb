@@ -90,10 +90,10 @@ Public Class frmInfoOwner
 
         If txtSearchOwnerCD.Text <> "" Then
             ' The label text is used as the filter column name, so lblSearchOwnerCD must read
-            ' exactly like the table column, with no " *" as on the edit labels. Quotes are
-            ' doubled to keep the LIKE literal intact.
+            ' exactly like the table column, with no " *" as on the edit labels. EscapeLikeValue
+            ' keeps quotes and wildcard characters inside the LIKE literal as typed.
             strSearchText = strSearchText & lblSearchOwnerCD.Text & " LIKE " & _
-                "'%" & txtSearchOwnerCD.Text.Replace("'", "''") & "%'"
+                "'%" & EscapeLikeValue(txtSearchOwnerCD.Text) & "%'"
         End If
 
         If txtSearchOwnerName.Text <> "" Then
@@ -101,7 +101,7 @@ Public Class frmInfoOwner
             ' Both conditions are joined with AND, so a row must contain both texts to stay
             ' visible.
             strSearchText = strSearchText & lblSearchOwnerName.Text & " LIKE " & _
-                "'%" & txtSearchOwnerName.Text.Replace("'", "''") & "%'"
+                "'%" & EscapeLikeValue(txtSearchOwnerName.Text) & "%'"
         End If
 
         '検索条件の設定

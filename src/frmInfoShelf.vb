@@ -59,13 +59,14 @@ Public Class frmInfoShelf
 
         If Not txtSearchShelfCD.Text = "" Then
             ' The column name comes from the label text, so the label must keep matching the
-            ' DataTable column. Quotes are doubled to keep them inside the LIKE literal.
-            strFilter &= lblSearchShelfCD.Text & " LIKE '%" & txtSearchShelfCD.Text.Replace("'", "''") & "%'"
+            ' DataTable column. EscapeLikeValue keeps quotes and wildcard characters inside the
+            ' LIKE literal as typed.
+            strFilter &= lblSearchShelfCD.Text & " LIKE '%" & EscapeLikeValue(txtSearchShelfCD.Text) & "%'"
         End If
 
         If Not txtSearchShelfName.Text = "" Then
             If Not strFilter = "" Then strFilter &= " AND "
-            strFilter &= lblSearchShelfName.Text & " LIKE '%" & txtSearchShelfName.Text.Replace("'", "''") & "%'"
+            strFilter &= lblSearchShelfName.Text & " LIKE '%" & EscapeLikeValue(txtSearchShelfName.Text) & "%'"
         End If
 
         ' An empty filter shows every row again.

@@ -99,6 +99,31 @@ Public Class InfoTests
             End Sub)
     End Sub
 
+    ''' <summary>検索欄の % [ * は文字として探す (荷主・棚・商品)</summary>
+    <Fact>
+    Public Sub SearchBoxesTakeWildcardCharactersAsText()
+        Run(Sub()
+                Dim main As frmMain = App.Main()
+                Dim id As Integer = Owner("86801", "荷主1%[*]")
+                Scalar("INSERT INTO 棚マスタ (棚CD, 棚名) VALUES ('T6D01', '棚1%[*]')")
+                Scalar("INSERT INTO 商品マスタ (管理CD, 商品CD, 商品名, 荷主ID) VALUES ('M6D', 'GT6D', '商品1%[*]', " & id & ")")
+                Using o As New frmInfoOwner(main), s As New frmInfoShelf(main), g As New frmInfoGoods(main)
+                    o.Show() : s.Show() : g.Show()
+                    g.txtOwnerCD.Text = "86801"
+                    For Each t In {Tuple.Create(o.txtSearchOwnerCD, o.dgvView, 0), Tuple.Create(o.txtSearchOwnerName, o.dgvView, 1),
+                                   Tuple.Create(s.txtSearchShelfCD, s.dgvView, 0), Tuple.Create(s.txtSearchShelfName, s.dgvView, 1),
+                                   Tuple.Create(g.txtSearchManegerCD, g.dgvView, 0), Tuple.Create(g.txtSearchGoodsCD, g.dgvView, 0),
+                                   Tuple.Create(g.txtSearchGoodsName, g.dgvView, 1)}
+                        For Each text As String In {"1%[*]", "["}
+                            t.Item1.Text = text
+                            Assert.Equal(t.Item3, t.Item2.Rows.Count)
+                        Next
+                        t.Item1.Text = ""
+                    Next
+                End Using
+            End Sub)
+    End Sub
+
     <Fact>
     Public Sub GoodsAddWithAutoCodeTasksAndInventoryThenEditEachField()
         Run(Sub()
