@@ -137,6 +137,9 @@ Public Class frmInfoCustomer
             ' DataTable.Select looks at every row in the table, not only the filtered view. The
             ' row is found even when the search filter hides it.
             drs = dbt.Select("顧客ID = " & Convert.ToString(dgvView.CurrentRow.Cells("顧客ID").Value))
+            ' Until EndEdit the row stays in the filtered view, so UpdateDatabase still finds it as the
+            ' current row.
+            drs(0).BeginEdit()
             drs(0).Item("顧客CD") = SetTableValue(txtEditCustomerCD.Text)
 
             drs(0).Item("登録日時") = Now.ToString("yyyy/MM/dd HH:mm:ss")
@@ -148,6 +151,7 @@ Public Class frmInfoCustomer
             tspbInfo.Value += 1
             '//データベースの更新
             UpdateDatabase()
+            drs(0).EndEdit()
             tspbInfo.Value += 1
 
             '//履歴マスタへの記録
@@ -179,6 +183,7 @@ Public Class frmInfoCustomer
             '//更新
             dbt = CType(dgvView.DataSource, DataTable)
             drs = dbt.Select("顧客ID = " & Convert.ToString(dgvView.CurrentRow.Cells("顧客ID").Value))
+            drs(0).BeginEdit()
             drs(0).Item("顧客名") = SetTableValue(txtEditCustomerName.Text)
 
             drs(0).Item("登録日時") = Now.ToString("yyyy/MM/dd HH:mm:ss")
@@ -189,6 +194,7 @@ Public Class frmInfoCustomer
             tspbInfo.Value += 1
             '//データベースの更新
             UpdateDatabase()
+            drs(0).EndEdit()
             tspbInfo.Value += 1
 
             '//履歴マスタへの記録
@@ -219,6 +225,7 @@ Public Class frmInfoCustomer
             '//更新
             dbt = CType(dgvView.DataSource, DataTable)
             drs = dbt.Select("顧客ID = " & Convert.ToString(dgvView.CurrentRow.Cells("顧客ID").Value))
+            drs(0).BeginEdit()
             drs(0).Item("住所1") = SetTableValue(txtEditAddress1.Text)
 
             drs(0).Item("登録日時") = Now.ToString("yyyy/MM/dd HH:mm:ss")
@@ -230,6 +237,7 @@ Public Class frmInfoCustomer
             tspbInfo.Value += 1
             '//データベースの更新
             UpdateDatabase()
+            drs(0).EndEdit()
             tspbInfo.Value += 1
 
             '//履歴マスタへの記録
@@ -258,6 +266,7 @@ Public Class frmInfoCustomer
             '//更新
             dbt = CType(dgvView.DataSource, DataTable)
             drs = dbt.Select("顧客ID = " & Convert.ToString(dgvView.CurrentRow.Cells("顧客ID").Value))
+            drs(0).BeginEdit()
             drs(0).Item("住所2") = SetTableValue(txtEditAddress2.Text)
 
             drs(0).Item("登録日時") = Now.ToString("yyyy/MM/dd HH:mm:ss")
@@ -269,6 +278,7 @@ Public Class frmInfoCustomer
             tspbInfo.Value += 1
             '//データベースの更新
             UpdateDatabase()
+            drs(0).EndEdit()
             tspbInfo.Value += 1
 
             '//履歴マスタへの記録
@@ -297,6 +307,7 @@ Public Class frmInfoCustomer
             '//更新
             dbt = CType(dgvView.DataSource, DataTable)
             drs = dbt.Select("顧客ID = " & Convert.ToString(dgvView.CurrentRow.Cells("顧客ID").Value))
+            drs(0).BeginEdit()
             drs(0).Item("住所3") = SetTableValue(txtEditAddress3.Text)
 
             drs(0).Item("登録日時") = Now.ToString("yyyy/MM/dd HH:mm:ss")
@@ -308,6 +319,7 @@ Public Class frmInfoCustomer
             tspbInfo.Value += 1
             '//データベースの更新
             UpdateDatabase()
+            drs(0).EndEdit()
             tspbInfo.Value += 1
 
             '//履歴マスタへの記録
@@ -336,6 +348,7 @@ Public Class frmInfoCustomer
             '//更新
             dbt = CType(dgvView.DataSource, DataTable)
             drs = dbt.Select("顧客ID = " & Convert.ToString(dgvView.CurrentRow.Cells("顧客ID").Value))
+            drs(0).BeginEdit()
             drs(0).Item("TEL") = SetTableValue(txtEditTEL.Text)
 
             drs(0).Item("登録日時") = Now.ToString("yyyy/MM/dd HH:mm:ss")
@@ -347,6 +360,7 @@ Public Class frmInfoCustomer
             tspbInfo.Value += 1
             '//データベースの更新
             UpdateDatabase()
+            drs(0).EndEdit()
             tspbInfo.Value += 1
 
             '//履歴マスタへの記録
@@ -375,6 +389,7 @@ Public Class frmInfoCustomer
             '//更新
             dbt = CType(dgvView.DataSource, DataTable)
             drs = dbt.Select("顧客ID = " & Convert.ToString(dgvView.CurrentRow.Cells("顧客ID").Value))
+            drs(0).BeginEdit()
             drs(0).Item("FAX") = SetTableValue(txtEditFAX.Text)
 
             drs(0).Item("登録日時") = Now.ToString("yyyy/MM/dd HH:mm:ss")
@@ -386,6 +401,7 @@ Public Class frmInfoCustomer
             tspbInfo.Value += 1
             '//データベースの更新
             UpdateDatabase()
+            drs(0).EndEdit()
             tspbInfo.Value += 1
 
             '//履歴マスタへの記録

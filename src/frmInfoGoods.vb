@@ -210,6 +210,9 @@ Public Class frmInfoGoods
                         Convert.ToString(dgvView.CurrentRow.Cells("商品ID").Value) _
                         )
 
+        ' Until EndEdit the row stays in the filtered view, so UpdateDatabase still finds it as the
+        ' current row.
+        dgr(0).BeginEdit()
         dgr(0).Item("管理CD") = SetTableValue( _
                                     txtEditManegerCD.Text _
                                 )
@@ -225,6 +228,7 @@ Public Class frmInfoGoods
         tspbInfo.Value += 1
         ' データベースを更新
         UpdateDatabase()
+        dgr(0).EndEdit()
 
         ' History is written after the update and records the new value.
         tspbInfo.Value += 1
@@ -269,6 +273,7 @@ Public Class frmInfoGoods
                         Convert.ToString(dgvView.CurrentRow.Cells("商品ID").Value) _
                         )
 
+        dgr(0).BeginEdit()
         dgr(0).Item("商品CD") = SetTableValue( _
                                     txtEditGoodsCD.Text _
                                 )
@@ -283,6 +288,7 @@ Public Class frmInfoGoods
         tspbInfo.Value += 1
         ' データベースを更新
         UpdateDatabase()
+        dgr(0).EndEdit()
 
         tspbInfo.Value += 1
         ' 変更履歴をデータベースに追加
@@ -326,6 +332,7 @@ Public Class frmInfoGoods
                         Convert.ToString(dgvView.CurrentRow.Cells("商品ID").Value) _
                         )
 
+        dgr(0).BeginEdit()
         dgr(0).Item("商品名") = SetTableValue( _
                                     txtEditGoodsName.Text _
                                 )
@@ -340,6 +347,7 @@ Public Class frmInfoGoods
         tspbInfo.Value += 1
         ' データベースを更新
         UpdateDatabase()
+        dgr(0).EndEdit()
 
         tspbInfo.Value += 1
         ' 変更履歴をデータベースに追加

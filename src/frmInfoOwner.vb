@@ -174,6 +174,9 @@ Public Class frmInfoOwner
         dr = dt.Select("荷主ID = " & Convert.ToString(dgvView.CurrentRow.Cells("荷主ID").Value))
 
         '編集データ格納
+        ' Until EndEdit the row stays in the filtered view, so UpdateDatabase still finds it as the
+        ' current row.
+        dr(0).BeginEdit()
         dr(0)("荷主CD") = SetTableValue(txtEditOwnerCD.Text)
         ' The timestamp is stored as text in this format. InsertDatabase declares it as DateTime
         ' when building the insert.
@@ -187,6 +190,7 @@ Public Class frmInfoOwner
         '編集　実行
         tspbInfo.Value += 1
         Call UpdateDatabase()
+        dr(0).EndEdit()
 
         tspbInfo.Value += 1
         ' The history entry records which field changed and its new value.
@@ -223,6 +227,7 @@ Public Class frmInfoOwner
         dr = dt.Select("荷主ID = " & Convert.ToString(dgvView.CurrentRow.Cells("荷主ID").Value))
 
         '編集データ格納
+        dr(0).BeginEdit()
         dr(0)("荷主名") = SetTableValue(txtEditOwnerName.Text)
         dr(0)("登録日時") = Now.ToString("yyyy/MM/dd HH:mm:ss")
         dr(0)("ユーザーID") = strUserID
@@ -233,6 +238,7 @@ Public Class frmInfoOwner
         '編集　実行
         tspbInfo.Value += 1
         Call UpdateDatabase()
+        dr(0).EndEdit()
 
         tspbInfo.Value += 1
         Call InsertMasterHistoryDB("荷主マスタ", CInt(dr(0)("荷主ID")), CInt(GetIDfromName("作業", "変更")), _

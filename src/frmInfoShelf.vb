@@ -106,7 +106,9 @@ Public Class frmInfoShelf
             Dim DtTable As DataTable = dgvView.DataSource
             Dim drArr() As DataRow = DtTable.Select("棚ID = " & Convert.ToString(dgvView.CurrentRow.Cells("棚ID").Value))
             ' The row is updated first because UpdateDatabase reads the values it writes from this
-            ' row.
+            ' row. Until EndEdit the row stays in the filtered view, so UpdateDatabase still finds it
+            ' as the current row.
+            drArr(0).BeginEdit()
             drArr(0)("棚CD") = SetTableValue(txtEditShelfCD.Text)
             drArr(0)("登録日時") = Now.ToString("yyyy/MM/dd HH:mm:ss")
             drArr(0)("ユーザーID") = strUserID
@@ -117,6 +119,7 @@ Public Class frmInfoShelf
 
             tspbInfo.Value += 1
             UpdateDatabase()
+            drArr(0).EndEdit()
 
             tspbInfo.Value += 1
             InsertMasterHistoryDB("棚マスタ", drArr(0)("棚ID"), GetIDfromName("作業", "変更"), "棚CD", drArr(0)("棚CD"))
@@ -143,6 +146,7 @@ Public Class frmInfoShelf
         Else
             Dim DtTable As DataTable = dgvView.DataSource
             Dim drArr() As DataRow = DtTable.Select("棚ID = " & Convert.ToString(dgvView.CurrentRow.Cells("棚ID").Value))
+            drArr(0).BeginEdit()
             drArr(0)("棚名") = SetTableValue(txtEditShelfName.Text)
             drArr(0)("登録日時") = Now.ToString("yyyy/MM/dd HH:mm:ss")
             drArr(0)("ユーザーID") = strUserID
@@ -153,6 +157,7 @@ Public Class frmInfoShelf
 
             tspbInfo.Value += 1
             UpdateDatabase()
+            drArr(0).EndEdit()
 
             tspbInfo.Value += 1
             InsertMasterHistoryDB("棚マスタ", drArr(0)("棚ID"), GetIDfromName("作業", "変更"), "棚名", drArr(0)("棚名"))

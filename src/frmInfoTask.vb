@@ -74,7 +74,9 @@ Public Class frmInfoTask
             Dim dt As DataTable = DirectCast(dgvView.DataSource, DataTable)
             Dim dr() As DataRow = dt.Select("作業ID = " & Convert.ToString(dgvView.CurrentRow.Cells("作業ID").Value))
             ' The table row is changed first because UpdateDatabase builds its statement from this
-            ' row's values.
+            ' row's values. Until EndEdit the row stays in the filtered view, so the current row
+            ' that UpdateDatabase looks up is still this one.
+            dr(0).BeginEdit()
             dr(0)("作業CD") = SetTableValue(txtEditTaskCD.Text)
             dr(0)("登録日時") = Now.ToString("yyyy/MM/dd HH:mm:ss")
             dr(0)("ユーザーID") = strUserID
@@ -86,6 +88,7 @@ Public Class frmInfoTask
             tspbInfo.Value += 1
             'DBを更新
             UpdateDatabase()
+            dr(0).EndEdit()
             tspbInfo.Value += 1
             '履歴マスタを更新
             InsertMasterHistoryDB("作業マスタ", CInt(dr(0)("作業ID")), CInt(GetIDfromName("作業", "変更")), "作業CD", CStr(dr(0)("作業CD")))
@@ -106,6 +109,7 @@ Public Class frmInfoTask
             'dgvView編集中の行のテキスト値変更時
             Dim dt As DataTable = DirectCast(dgvView.DataSource, DataTable)
             Dim dr() As DataRow = dt.Select("作業ID = " & Convert.ToString(dgvView.CurrentRow.Cells("作業ID").Value))
+            dr(0).BeginEdit()
             dr(0)("作業名") = SetTableValue(txtEditTaskName.Text)
             dr(0)("登録日時") = Now.ToString("yyyy/MM/dd HH:mm:ss")
             dr(0)("ユーザーID") = strUserID
@@ -115,6 +119,7 @@ Public Class frmInfoTask
             tspbInfo.Value += 1
             'DBを更新
             UpdateDatabase()
+            dr(0).EndEdit()
             tspbInfo.Value += 1
             '履歴マスタを更新
             InsertMasterHistoryDB("作業マスタ", CInt(dr(0)("作業ID")), CInt(GetIDfromName("作業", "変更")), "作業名", CStr(dr(0)("作業名")))

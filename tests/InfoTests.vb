@@ -212,6 +212,42 @@ Public Class InfoTests
             End Sub)
     End Sub
 
+    ''' <summary>検索で絞った行を、絞り込みから外れる値に直しても、その行に保存される</summary>
+    <Fact>
+    Public Sub EditThatLeavesTheSearchIsSavedToItsRow()
+        Run(Sub()
+                Dim main As frmMain = App.Main()
+                Scalar("INSERT INTO 作業マスタ (作業CD, 作業名, ユーザーID) VALUES ('0981', '作業テストF', 1)")
+                Try
+                    Using f As New frmInfoTask(main)
+                        f.Show()
+                        f.txtSearchTaskCD.Text = "0981"
+                        SelectRow(f.dgvView, "作業CD", "0981")
+                        Assert.Empty(Leave(f, f.txtEditTaskCD, "0982"))
+                        Assert.Equal("作業テストF", Scalar("SELECT 作業名 FROM 作業マスタ WHERE 作業CD = '0982'"))
+                    End Using
+                Finally
+                    Scalar("DELETE FROM 作業マスタ WHERE 作業名 LIKE '作業テスト%'")
+                End Try
+                Dim id As Integer = Owner("86811", "荷主テストF")
+                Scalar("INSERT INTO 棚マスタ (棚CD, 棚名) VALUES ('T6F01', '棚テストF')")
+                Scalar("INSERT INTO 顧客マスタ (顧客CD, 顧客名, 荷主ID) VALUES ('86812', '顧客テストF', " & id & ")")
+                Scalar("INSERT INTO 商品マスタ (商品CD, 商品名, 荷主ID) VALUES ('GT6F', '商品テストF', " & id & ")")
+                Using o As New frmInfoOwner(main), s As New frmInfoShelf(main), c As New frmInfoCustomer(main), g As New frmInfoGoods(main)
+                    o.Show() : s.Show() : c.Show() : g.Show()
+                    c.txtOwnerCD.Text = "86811" : g.txtOwnerCD.Text = "86811"
+                    o.txtSearchOwnerName.Text = "テストF" : s.txtSearchShelfName.Text = "テストF"
+                    c.txtSearchCustomerName.Text = "テストF" : g.txtSearchGoodsName.Text = "テストF"
+                    Assert.Empty(Leave(o, o.txtEditOwnerName, "荷主テストG"))
+                    Assert.Empty(Leave(s, s.txtEditShelfName, "棚テストG"))
+                    Assert.Empty(Leave(c, c.txtEditCustomerName, "顧客テストG"))
+                    Assert.Empty(Leave(g, g.txtEditGoodsName, "商品テストG"))
+                    Assert.Equal("86811|T6F01|86812|GT6F", Convert.ToString(Scalar("SELECT (SELECT 荷主CD FROM 荷主マスタ WHERE 荷主名 = '荷主テストG') || '|' || (SELECT 棚CD FROM 棚マスタ WHERE 棚名 = '棚テストG') || '|' || " &
+                                                               "(SELECT 顧客CD FROM 顧客マスタ WHERE 顧客名 = '顧客テストG') || '|' || (SELECT 商品CD FROM 商品マスタ WHERE 商品名 = '商品テストG')")))
+                End Using
+            End Sub)
+    End Sub
+
     <Fact>
     Public Sub TaskAddPerCategoryEditAndBaseRowsLocked()
         Run(Sub()
