@@ -334,8 +334,9 @@ Public Class frmInfoOwner
         dlg.ShowDialog(Me)
 
         ' The grid is reloaded so imported rows appear. This rebinds DataSource and resets the
-        ' current cell.
+        ' current cell, so the search filter is set again on the new table.
         Call SetdgvView()
+        Call txtSearch_TextChanged(Me, EventArgs.Empty)
 
     End Sub
 

@@ -215,8 +215,9 @@ Public Class frmInfoShelf
     Private Sub btnImport_Click(sender As System.Object, e As System.EventArgs) Handles btnImport.Click
         Dim dlg As New dlgImport(Me)
         dlg.ShowDialog(Me)
-        ' The grid is reloaded so that imported rows appear.
+        ' The grid is reloaded so that imported rows appear, and the search filter is set again.
         SetdgvView()
+        txtSearch_TextChanged(Me, EventArgs.Empty)
     End Sub
 
     Private Sub btnExport_Click(sender As System.Object, e As System.EventArgs) Handles btnExport.Click
