@@ -532,6 +532,7 @@ Public Class frmInfoCustomer
         If (CheckPrinter()) Then
             dialog.ShowDialog()
         End If
+        dialog.Dispose()
     End Sub
 
     Private Sub btnPrint_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPrint.Click

@@ -705,6 +705,7 @@ Public Class frmInfoGoods
         If CheckPrinter() Then
             dlgP.ShowDialog()
         End If
+        dlgP.Dispose()
     End Sub
 
     ' 印刷ボタンクリックイベントハンドラ

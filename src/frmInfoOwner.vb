@@ -378,6 +378,7 @@ Public Class frmInfoOwner
         If CheckPrinter() = True Then
             PP.ShowDialog()
         End If
+        PP.Dispose()
 
     End Sub
 

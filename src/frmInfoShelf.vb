@@ -238,6 +238,7 @@ Public Class frmInfoShelf
 
         Dim dlg As New dlgPreview
         If CheckPrinter() Then dlg.ShowDialog()
+        dlg.Dispose()
     End Sub
 
     Private Sub btnPrint_Click(sender As System.Object, e As System.EventArgs) Handles btnPrint.Click

@@ -199,6 +199,7 @@ Public Class frmInfoTask
         dgvPrint = dgvView
         Dim dlg As New dlgPreview
         If CheckPrinter() Then dlg.ShowDialog()
+        dlg.Dispose()
     End Sub
 
     Private Sub btnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
