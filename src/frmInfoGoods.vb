@@ -210,6 +210,9 @@ Public Class frmInfoGoods
                         Convert.ToString(dgvView.CurrentRow.Cells("商品ID").Value) _
                         )
 
+        ' Until EndEdit the row stays in the filtered view, so UpdateDatabase still finds it as the
+        ' current row.
+        dgr(0).BeginEdit()
         dgr(0).Item("管理CD") = SetTableValue( _
                                     txtEditManegerCD.Text _
                                 )
@@ -225,6 +228,7 @@ Public Class frmInfoGoods
         tspbInfo.Value += 1
         ' データベースを更新
         UpdateDatabase()
+        dgr(0).EndEdit()
 
         ' History is written after the update and records the new value.
         tspbInfo.Value += 1
@@ -269,6 +273,7 @@ Public Class frmInfoGoods
                         Convert.ToString(dgvView.CurrentRow.Cells("商品ID").Value) _
                         )
 
+        dgr(0).BeginEdit()
         dgr(0).Item("商品CD") = SetTableValue( _
                                     txtEditGoodsCD.Text _
                                 )
@@ -283,6 +288,7 @@ Public Class frmInfoGoods
         tspbInfo.Value += 1
         ' データベースを更新
         UpdateDatabase()
+        dgr(0).EndEdit()
 
         tspbInfo.Value += 1
         ' 変更履歴をデータベースに追加
@@ -326,6 +332,7 @@ Public Class frmInfoGoods
                         Convert.ToString(dgvView.CurrentRow.Cells("商品ID").Value) _
                         )
 
+        dgr(0).BeginEdit()
         dgr(0).Item("商品名") = SetTableValue( _
                                     txtEditGoodsName.Text _
                                 )
@@ -340,6 +347,7 @@ Public Class frmInfoGoods
         tspbInfo.Value += 1
         ' データベースを更新
         UpdateDatabase()
+        dgr(0).EndEdit()
 
         tspbInfo.Value += 1
         ' 変更履歴をデータベースに追加
@@ -697,6 +705,7 @@ Public Class frmInfoGoods
         If CheckPrinter() Then
             dlgP.ShowDialog()
         End If
+        dlgP.Dispose()
     End Sub
 
     ' 印刷ボタンクリックイベントハンドラ
@@ -971,22 +980,22 @@ Public Class frmInfoGoods
         If txtSearchManegerCD.Text <> "" Then
             If strFilter <> "" Then strFilter &= " AND "
             ' The label text is used as the column name in the filter, so renaming a search label
-            ' breaks the filter. Single quotes are doubled so the typed text stays inside the LIKE
-            ' literal, and the % on each side makes it a substring match.
+            ' breaks the filter. EscapeLikeValue keeps quotes and wildcard characters of the typed
+            ' text inside the LIKE literal, and the % on each side makes it a substring match.
             strFilter &= lblSearchManegerCD.Text & " LIKE '%" & _
-                            txtSearchManegerCD.Text.Replace("'", "''") & "%'"
+                            EscapeLikeValue(txtSearchManegerCD.Text) & "%'"
         End If
 
         If txtSearchGoodsCD.Text <> "" Then
             If strFilter <> "" Then strFilter &= " AND "
             strFilter &= lblSearchGoodsCD.Text & " LIKE '%" & _
-                            txtSearchGoodsCD.Text.Replace("'", "''") & "%'"
+                            EscapeLikeValue(txtSearchGoodsCD.Text) & "%'"
         End If
 
         If txtSearchGoodsName.Text <> "" Then
             If strFilter <> "" Then strFilter &= " AND "
             strFilter &= lblSearchGoodsName.Text & " LIKE '%" & _
-                            txtSearchGoodsName.Text.Replace("'", "''") & "%'"
+                            EscapeLikeValue(txtSearchGoodsName.Text) & "%'"
         End If
 
         dt.DefaultView.RowFilter = strFilter

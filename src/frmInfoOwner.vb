@@ -90,10 +90,10 @@ Public Class frmInfoOwner
 
         If txtSearchOwnerCD.Text <> "" Then
             ' The label text is used as the filter column name, so lblSearchOwnerCD must read
-            ' exactly like the table column, with no " *" as on the edit labels. Quotes are
-            ' doubled to keep the LIKE literal intact.
+            ' exactly like the table column, with no " *" as on the edit labels. EscapeLikeValue
+            ' keeps quotes and wildcard characters inside the LIKE literal as typed.
             strSearchText = strSearchText & lblSearchOwnerCD.Text & " LIKE " & _
-                "'%" & txtSearchOwnerCD.Text.Replace("'", "''") & "%'"
+                "'%" & EscapeLikeValue(txtSearchOwnerCD.Text) & "%'"
         End If
 
         If txtSearchOwnerName.Text <> "" Then
@@ -101,7 +101,7 @@ Public Class frmInfoOwner
             ' Both conditions are joined with AND, so a row must contain both texts to stay
             ' visible.
             strSearchText = strSearchText & lblSearchOwnerName.Text & " LIKE " & _
-                "'%" & txtSearchOwnerName.Text.Replace("'", "''") & "%'"
+                "'%" & EscapeLikeValue(txtSearchOwnerName.Text) & "%'"
         End If
 
         '検索条件の設定
@@ -174,6 +174,9 @@ Public Class frmInfoOwner
         dr = dt.Select("荷主ID = " & Convert.ToString(dgvView.CurrentRow.Cells("荷主ID").Value))
 
         '編集データ格納
+        ' Until EndEdit the row stays in the filtered view, so UpdateDatabase still finds it as the
+        ' current row.
+        dr(0).BeginEdit()
         dr(0)("荷主CD") = SetTableValue(txtEditOwnerCD.Text)
         ' The timestamp is stored as text in this format. InsertDatabase declares it as DateTime
         ' when building the insert.
@@ -187,6 +190,7 @@ Public Class frmInfoOwner
         '編集　実行
         tspbInfo.Value += 1
         Call UpdateDatabase()
+        dr(0).EndEdit()
 
         tspbInfo.Value += 1
         ' The history entry records which field changed and its new value.
@@ -223,6 +227,7 @@ Public Class frmInfoOwner
         dr = dt.Select("荷主ID = " & Convert.ToString(dgvView.CurrentRow.Cells("荷主ID").Value))
 
         '編集データ格納
+        dr(0).BeginEdit()
         dr(0)("荷主名") = SetTableValue(txtEditOwnerName.Text)
         dr(0)("登録日時") = Now.ToString("yyyy/MM/dd HH:mm:ss")
         dr(0)("ユーザーID") = strUserID
@@ -233,6 +238,7 @@ Public Class frmInfoOwner
         '編集　実行
         tspbInfo.Value += 1
         Call UpdateDatabase()
+        dr(0).EndEdit()
 
         tspbInfo.Value += 1
         Call InsertMasterHistoryDB("荷主マスタ", CInt(dr(0)("荷主ID")), CInt(GetIDfromName("作業", "変更")), _
@@ -328,8 +334,9 @@ Public Class frmInfoOwner
         dlg.ShowDialog(Me)
 
         ' The grid is reloaded so imported rows appear. This rebinds DataSource and resets the
-        ' current cell.
+        ' current cell, so the search filter is set again on the new table.
         Call SetdgvView()
+        Call txtSearch_TextChanged(Me, EventArgs.Empty)
 
     End Sub
 
@@ -371,6 +378,7 @@ Public Class frmInfoOwner
         If CheckPrinter() = True Then
             PP.ShowDialog()
         End If
+        PP.Dispose()
 
     End Sub
 

@@ -59,13 +59,14 @@ Public Class frmInfoShelf
 
         If Not txtSearchShelfCD.Text = "" Then
             ' The column name comes from the label text, so the label must keep matching the
-            ' DataTable column. Quotes are doubled to keep them inside the LIKE literal.
-            strFilter &= lblSearchShelfCD.Text & " LIKE '%" & txtSearchShelfCD.Text.Replace("'", "''") & "%'"
+            ' DataTable column. EscapeLikeValue keeps quotes and wildcard characters inside the
+            ' LIKE literal as typed.
+            strFilter &= lblSearchShelfCD.Text & " LIKE '%" & EscapeLikeValue(txtSearchShelfCD.Text) & "%'"
         End If
 
         If Not txtSearchShelfName.Text = "" Then
             If Not strFilter = "" Then strFilter &= " AND "
-            strFilter &= lblSearchShelfName.Text & " LIKE '%" & txtSearchShelfName.Text.Replace("'", "''") & "%'"
+            strFilter &= lblSearchShelfName.Text & " LIKE '%" & EscapeLikeValue(txtSearchShelfName.Text) & "%'"
         End If
 
         ' An empty filter shows every row again.
@@ -105,7 +106,9 @@ Public Class frmInfoShelf
             Dim DtTable As DataTable = dgvView.DataSource
             Dim drArr() As DataRow = DtTable.Select("棚ID = " & Convert.ToString(dgvView.CurrentRow.Cells("棚ID").Value))
             ' The row is updated first because UpdateDatabase reads the values it writes from this
-            ' row.
+            ' row. Until EndEdit the row stays in the filtered view, so UpdateDatabase still finds it
+            ' as the current row.
+            drArr(0).BeginEdit()
             drArr(0)("棚CD") = SetTableValue(txtEditShelfCD.Text)
             drArr(0)("登録日時") = Now.ToString("yyyy/MM/dd HH:mm:ss")
             drArr(0)("ユーザーID") = strUserID
@@ -116,6 +119,7 @@ Public Class frmInfoShelf
 
             tspbInfo.Value += 1
             UpdateDatabase()
+            drArr(0).EndEdit()
 
             tspbInfo.Value += 1
             InsertMasterHistoryDB("棚マスタ", drArr(0)("棚ID"), GetIDfromName("作業", "変更"), "棚CD", drArr(0)("棚CD"))
@@ -142,6 +146,7 @@ Public Class frmInfoShelf
         Else
             Dim DtTable As DataTable = dgvView.DataSource
             Dim drArr() As DataRow = DtTable.Select("棚ID = " & Convert.ToString(dgvView.CurrentRow.Cells("棚ID").Value))
+            drArr(0).BeginEdit()
             drArr(0)("棚名") = SetTableValue(txtEditShelfName.Text)
             drArr(0)("登録日時") = Now.ToString("yyyy/MM/dd HH:mm:ss")
             drArr(0)("ユーザーID") = strUserID
@@ -152,6 +157,7 @@ Public Class frmInfoShelf
 
             tspbInfo.Value += 1
             UpdateDatabase()
+            drArr(0).EndEdit()
 
             tspbInfo.Value += 1
             InsertMasterHistoryDB("棚マスタ", drArr(0)("棚ID"), GetIDfromName("作業", "変更"), "棚名", drArr(0)("棚名"))
@@ -209,8 +215,9 @@ Public Class frmInfoShelf
     Private Sub btnImport_Click(sender As System.Object, e As System.EventArgs) Handles btnImport.Click
         Dim dlg As New dlgImport(Me)
         dlg.ShowDialog(Me)
-        ' The grid is reloaded so that imported rows appear.
+        ' The grid is reloaded so that imported rows appear, and the search filter is set again.
         SetdgvView()
+        txtSearch_TextChanged(Me, EventArgs.Empty)
     End Sub
 
     Private Sub btnExport_Click(sender As System.Object, e As System.EventArgs) Handles btnExport.Click
@@ -231,6 +238,7 @@ Public Class frmInfoShelf
 
         Dim dlg As New dlgPreview
         If CheckPrinter() Then dlg.ShowDialog()
+        dlg.Dispose()
     End Sub
 
     Private Sub btnPrint_Click(sender As System.Object, e As System.EventArgs) Handles btnPrint.Click
