@@ -188,6 +188,8 @@ Public Class frmInfoUser
         ' ユーザー情報テーブルに該当するデータが1件のはず
         dt = CType(dgvView.DataSource, DataTable)
         drs = dt.Select("ユーザーID = " & Convert.ToString(dgvView.CurrentRow.Cells("ユーザーID").Value))
+        ' EndEdit までは行が絞り込みに残り、UpdateDatabase が現在行として見つける
+        drs(0).BeginEdit()
         drs(0)("ユーザーCD") = SetTableValue(txtEditUserCD.Text)
         drs(0)("登録日時") = Now().ToString("yyyy/MM/dd HH:mm:ss")
 
@@ -196,7 +198,8 @@ Public Class frmInfoUser
 
         ' 更新
         tspbInfo.Value += 1
-        Call UpdateDatabase(drs)
+        Call UpdateDatabase()
+        drs(0).EndEdit()
         tspbInfo.Value += 1
 
         ' 履歴テーブルの更新
@@ -238,6 +241,7 @@ Public Class frmInfoUser
         ' ユーザー情報テーブルに該当するデータが1件のはず
         dt = CType(dgvView.DataSource, DataTable)
         drs = dt.Select("ユーザーID = " & Convert.ToString(dgvView.CurrentRow.Cells("ユーザーID").Value))
+        drs(0).BeginEdit()
         drs(0)("ユーザー名") = SetTableValue(txtEditUserName.Text)
         drs(0)("登録日時") = Now().ToString("yyyy/MM/dd HH:mm:ss")
 
@@ -246,7 +250,8 @@ Public Class frmInfoUser
 
         ' 更新
         tspbInfo.Value += 1
-        Call UpdateDatabase(drs)
+        Call UpdateDatabase()
+        drs(0).EndEdit()
         tspbInfo.Value += 1
 
         ' 履歴テーブルの更新
@@ -288,6 +293,7 @@ Public Class frmInfoUser
         ' ユーザー情報テーブルに該当するデータが1件のはず
         dt = CType(dgvView.DataSource, DataTable)
         drs = dt.Select("ユーザーID = " & Convert.ToString(dgvView.CurrentRow.Cells("ユーザーID").Value))
+        drs(0).BeginEdit()
         drs(0)("パスワード") = SetTableValue(txtEditPassword.Text)
         drs(0)("登録日時") = Now().ToString("yyyy/MM/dd HH:mm:ss")
 
@@ -296,7 +302,8 @@ Public Class frmInfoUser
 
         ' 更新
         tspbInfo.Value += 1
-        Call UpdateDatabase(drs)
+        Call UpdateDatabase()
+        drs(0).EndEdit()
         tspbInfo.Value += 1
 
         ' 履歴テーブルの更新
@@ -652,12 +659,27 @@ Public Class frmInfoUser
     ' 備考:
     '----------------------------------------
     '
-    Private Sub UpdateDatabase(ByVal drs As System.Data.DataRow())
+    Private Sub UpdateDatabase()
 
-        ' drs は呼び出し元が変更した行 (並べ替えや絞り込みで一覧の現在行が動いても、その行を書く)
+        ' 変数名:drs
+        ' 機能:DataRow()
+        ' 備考:更新対象
+        Dim drs As System.Data.DataRow()
+
+        ' 変数名:dt
+        ' 機能:DataTable
+        ' 備考:
+        Dim dt As System.Data.DataTable
+
         If dgvView.DataSource Is Nothing Then
             Exit Sub
+        ElseIf dgvView.CurrentRow Is Nothing Then
+            Exit Sub
         End If
+
+        ' ユーザー情報テーブルは重複データはないはず
+        dt = CType(dgvView.DataSource, DataTable)
+        drs = dt.Select("ユーザーID = " & Convert.ToString(dgvView.CurrentRow.Cells("ユーザーID").Value))
 
         Using cn As New System.Data.OleDb.OleDbConnection(Provider)
             Using cmd As System.Data.OleDb.OleDbCommand = cn.CreateCommand()
