@@ -134,7 +134,7 @@ As Boolean
 
     ''' <summary>
     ''' Opens the port for exclusive use (share mode 0), so a port already held by another process
-    ''' fails here. Returns False at the first failing step.
+    ''' fails here. Returns False at the first failing step, closing the port if it was opened.
     ''' </summary>
     Public Function Connect(ByVal PortNum As String, _
         ByVal BaudRate As Integer, _
@@ -170,6 +170,7 @@ As Boolean
         ' The current settings are read first, so every field not assigned below keeps the
         ' device's existing value.
         If Not GetCommState(hSerialPort, udtDCB) Then
+            Close()
             Return False
         End If
 
@@ -181,12 +182,14 @@ As Boolean
         udtDCB.StopBits = StopBit
 
         If Not SetCommState(hSerialPort, udtDCB) Then
+            Close()
             Return False
         End If
 
         'デバイスのタイムアウト係数を取得する
         Dim udtCommTimeouts As COMMTIMEOUTS
         If Not GetCommTimeouts(hSerialPort, udtCommTimeouts) Then
+            Close()
             Return False
         End If
 
@@ -204,6 +207,7 @@ As Boolean
 
         'デバイスの設定を行う
         If Not SetCommTimeouts(hSerialPort, udtCommTimeouts) Then
+            Close()
             Return False
         End If
 
