@@ -233,6 +233,9 @@ ErrRtn:
     '機能：ヘッダー受信処理　
     Private Function ReceiveHed(ByRef DataCnt As Integer) As Boolean
 
+        '   初期化処理
+        AckSndFlg = False
+
         '   ヘッダー受信
         Do
             If UserIntChk() Then
@@ -240,8 +243,9 @@ ErrRtn:
                 Exit Function
             End If
 
-            ' This parses the chunk ReceiveSync already read, from index 0, so bytes before the
-            ' SOH are skipped by the BlkIndex = 0 test.
+            ' The first pass parses the chunk ReceiveSync already read and each later pass the
+            ' chunk read at the foot of the loop, from index 0, so bytes before the SOH are skipped
+            ' by the BlkIndex = 0 test.
             If ComReadLen > 0 Then
                 RcvIndex = 0
                 Do
@@ -263,7 +267,8 @@ ErrRtn:
                             End If
                         End If
 
-                        BlkIndex = BlkIndex + 1
+                        ' After a failed check BlkIndex stays 0, so the next byte is searched for SOH.
+                        If BlkIndex <> 0 Then BlkIndex = BlkIndex + 1
 
                         If BlkIndex = 11 Then
                             '   チェックサムチェック
@@ -293,6 +298,10 @@ ErrRtn:
                 Exit Do
             End If
 
+            '   データ受信処理
+            If Not ReceiveCom(comReadBuf, rdBufSize, ComReadLen) Then
+                GoTo ErrRtn
+            End If
 
             System.Windows.Forms.Application.DoEvents()
         Loop

@@ -386,6 +386,32 @@ Public Class WorkTests
         End Sub)
     End Sub
 
+    Private Const Hidden = BindingFlags.Instance Or BindingFlags.NonPublic
+
+    ''' <summary>読んだ chunk を端末受信のヘッダー受信に渡し、ブロック数を返す。seen はその間のメッセージ
+    ''' (シリアル通信の DLL はここにないため、次の送受信はエラーのメッセージになる)</summary>
+    Private Shared Function ReceiveHed(p As NL9728IOPort, chunk() As Byte, ByRef seen As List(Of String)) As Integer
+        p.GetType().GetField("comReadBuf", Hidden).SetValue(p, chunk)
+        p.GetType().GetField("ComReadLen", Hidden).SetValue(p, CLng(chunk.Length))
+        p.GetType().GetField("BlkIndex", Hidden).SetValue(p, 0) ' ReceiveMain と同じく
+        Dim args() As Object = {0}
+        seen = Answering(Sub() p.GetType().GetMethod("ReceiveHed", Hidden).Invoke(p, args))
+        Return CInt(args(0))
+    End Function
+
+    <Fact>
+    Public Sub TerminalReceivesHeader()
+        Run(Sub()
+            Dim p As New NL9728IOPort
+            Dim seen As List(Of String) = Nothing
+            ' 順序番号の確認に外れた SOH のあとのヘッダーも読む (ブロック数 0x012C = 300)
+            Assert.Equal(300, ReceiveHed(p, {1, 5, 5, 1, 0, &HFF, 0, 0, 0, 0, &H2C, 1, 0, &H2D}, seen))
+            ' 同じインスタンスの二度目の受信で途中までのヘッダーは、ACK も NAK もせずに続きを読む
+            ReceiveHed(p, {1, 0, &HFF, &H2C, 1}, seen)
+            Assert.Contains("予期しないエラー(受信)", seen.Single())
+        End Sub)
+    End Sub
+
     <Fact>
     Public Sub ConditionListsOpenTransactions()
         Run(Sub()
