@@ -28,6 +28,7 @@ Friend Class NL9728IOPort
     Private ComReadLen As Long
     Private NakCnt As Integer
     Private CurString As String
+    Private Dr As DataRow
 
     Private Comm1RTSEnable As Boolean
     Private Comm1DTREnable As Boolean
@@ -396,7 +397,8 @@ ErrRtn:
                             End If
                         End If
 
-                        BlkIndex = BlkIndex + 1
+                        ' After a failed check BlkIndex stays 0, so the next byte is searched for STX.
+                        If BlkIndex <> 0 Then BlkIndex = BlkIndex + 1
 
                         If BlkIndex > 9 Then
                             ' The block is complete once the checksum byte is stored; with DataLen
@@ -545,9 +547,9 @@ ErrRtn:
 
     '機能：項目データをセルに置き換える
     Private Sub PuttoCel(ByRef InData() As Byte, ByVal Leng As Integer, ByRef DT As DataTable)
-        Dim Dr As DataRow
-
-        Dr = DT.NewRow
+        ' Dr is a field, so a record cut off at the end of a block keeps its earlier fields; a new
+        ' row is started only while no field of the record is stored yet.
+        If ColIndex = 0 Then Dr = DT.NewRow
         Dim commacnt As Integer
         Dim loopcnt As Integer
         Dim data As Long
@@ -555,8 +557,8 @@ ErrRtn:
 
         '   １行のデータを項目ごとにセルに置き換える
         commacnt = 0
-        ' Record text starts at index 8; CurString and ColIndex are fields, so a field cut off at
-        ' the end of a block continues in the next one.
+        ' Record text starts at index 8; CurString, ColIndex and Dr are fields, so a record cut off
+        ' at the end of a block continues in the next one.
         For loopcnt = 8 To Leng - 2
             '   文字列保存
             If CurString = "" Then

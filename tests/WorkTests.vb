@@ -413,6 +413,19 @@ Public Class WorkTests
     End Sub
 
     <Fact>
+    Public Sub TerminalRecordAcrossBlocks()
+        Dim p As New NL9728IOPort
+        Dim dt As New DataTable
+        p.GetType().GetMethod("GetDT", Hidden).Invoke(p, {dt})
+        ' データ ブロックの本文は 8 バイト目から、最後の 1 バイトは本文の外
+        For Each s In {"1,0001,2020/01/02", ",10:00:00,G0001,0001,5" & vbCr}
+            Dim block = New Byte(7) {}.Concat(System.Text.Encoding.ASCII.GetBytes(s)).Concat({CByte(3)}).ToArray()
+            p.GetType().GetMethod("PuttoCel", Hidden).Invoke(p, {block, block.Length, dt})
+        Next
+        Assert.Equal("1|0001|2020/01/02|10:00:00|G0001|0001|5", String.Join("|", dt.Rows.Cast(Of DataRow).Single().ItemArray))
+    End Sub
+
+    <Fact>
     Public Sub ConditionListsOpenTransactions()
         Run(Sub()
             Dim g = Goods(Owner(), 10)
