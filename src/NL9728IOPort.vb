@@ -60,6 +60,8 @@ Friend Class NL9728IOPort
         b = Leng
 
         On Error GoTo ErrSnd
+        ' Only the first Leng bytes of the buffer are sent.
+        ReDim Preserve Sdata(Leng - 1)
         If Not Send(Sdata) Then
             SendCom = False
             Exit Function
@@ -537,6 +539,8 @@ ErrGet:
         ErrMsg = "予期しないエラー(受信時) #" & Str(Err.Number) & "が発生しました。" & Err.Description
         MsgBox(ErrMsg, MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, Err.Description)
         ReceiveMain = False
+        ' A failed send comes here by GoTo with no error raised, and Resume would raise one.
+        If Err.Number = 0 Then GoTo ErrRtn
         ' Resume leaves error-handling mode before the port is closed at ErrRtn.
         Resume ErrRtn
 
