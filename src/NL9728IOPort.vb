@@ -28,6 +28,7 @@ Friend Class NL9728IOPort
     Private ComReadLen As Long
     Private NakCnt As Integer
     Private CurString As String
+    Private Dr As DataRow
 
     Private Comm1RTSEnable As Boolean
     Private Comm1DTREnable As Boolean
@@ -59,6 +60,8 @@ Friend Class NL9728IOPort
         b = Leng
 
         On Error GoTo ErrSnd
+        ' Only the first Leng bytes of the buffer are sent.
+        ReDim Preserve Sdata(Leng - 1)
         If Not Send(Sdata) Then
             SendCom = False
             Exit Function
@@ -233,6 +236,9 @@ ErrRtn:
     '機能：ヘッダー受信処理　
     Private Function ReceiveHed(ByRef DataCnt As Integer) As Boolean
 
+        '   初期化処理
+        AckSndFlg = False
+
         '   ヘッダー受信
         Do
             If UserIntChk() Then
@@ -240,8 +246,9 @@ ErrRtn:
                 Exit Function
             End If
 
-            ' This parses the chunk ReceiveSync already read, from index 0, so bytes before the
-            ' SOH are skipped by the BlkIndex = 0 test.
+            ' The first pass parses the chunk ReceiveSync already read and each later pass the
+            ' chunk read at the foot of the loop, from index 0, so bytes before the SOH are skipped
+            ' by the BlkIndex = 0 test.
             If ComReadLen > 0 Then
                 RcvIndex = 0
                 Do
@@ -263,7 +270,8 @@ ErrRtn:
                             End If
                         End If
 
-                        BlkIndex = BlkIndex + 1
+                        ' After a failed check BlkIndex stays 0, so the next byte is searched for SOH.
+                        If BlkIndex <> 0 Then BlkIndex = BlkIndex + 1
 
                         If BlkIndex = 11 Then
                             '   チェックサムチェック
@@ -293,6 +301,10 @@ ErrRtn:
                 Exit Do
             End If
 
+            '   データ受信処理
+            If Not ReceiveCom(comReadBuf, rdBufSize, ComReadLen) Then
+                GoTo ErrRtn
+            End If
 
             System.Windows.Forms.Application.DoEvents()
         Loop
@@ -387,7 +399,8 @@ ErrRtn:
                             End If
                         End If
 
-                        BlkIndex = BlkIndex + 1
+                        ' After a failed check BlkIndex stays 0, so the next byte is searched for STX.
+                        If BlkIndex <> 0 Then BlkIndex = BlkIndex + 1
 
                         If BlkIndex > 9 Then
                             ' The block is complete once the checksum byte is stored; with DataLen
@@ -526,6 +539,8 @@ ErrGet:
         ErrMsg = "予期しないエラー(受信時) #" & Str(Err.Number) & "が発生しました。" & Err.Description
         MsgBox(ErrMsg, MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, Err.Description)
         ReceiveMain = False
+        ' A failed send comes here by GoTo with no error raised, and Resume would raise one.
+        If Err.Number = 0 Then GoTo ErrRtn
         ' Resume leaves error-handling mode before the port is closed at ErrRtn.
         Resume ErrRtn
 
@@ -536,9 +551,9 @@ ErrRtn:
 
     '機能：項目データをセルに置き換える
     Private Sub PuttoCel(ByRef InData() As Byte, ByVal Leng As Integer, ByRef DT As DataTable)
-        Dim Dr As DataRow
-
-        Dr = DT.NewRow
+        ' Dr is a field, so a record cut off at the end of a block keeps its earlier fields; a new
+        ' row is started only while no field of the record is stored yet.
+        If ColIndex = 0 Then Dr = DT.NewRow
         Dim commacnt As Integer
         Dim loopcnt As Integer
         Dim data As Long
@@ -546,8 +561,8 @@ ErrRtn:
 
         '   １行のデータを項目ごとにセルに置き換える
         commacnt = 0
-        ' Record text starts at index 8; CurString and ColIndex are fields, so a field cut off at
-        ' the end of a block continues in the next one.
+        ' Record text starts at index 8; CurString, ColIndex and Dr are fields, so a record cut off
+        ' at the end of a block continues in the next one.
         For loopcnt = 8 To Leng - 2
             '   文字列保存
             If CurString = "" Then
