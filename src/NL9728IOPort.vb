@@ -157,13 +157,13 @@ ErrSnd:
         Dim timeout_set_flg As Boolean
         Dim CntChk As Integer
         Dim index As Integer
-        Dim temp_1() As Byte
+        Dim PrevReadBuf() As Byte
         Dim TimeoutTime As Date
 
         'データ要素数０に充填
         CntChk = 0
 
-        temp_1 = New Byte((rdBufSize) - 1) {}
+        PrevReadBuf = New Byte((rdBufSize) - 1) {}
 
         '   SYNC 受信
         Do
@@ -172,7 +172,7 @@ ErrSnd:
             CntChk = CntChk + 1
 
             '   ユーザ割り込み発生チェック
-            temp_1 = comReadBuf
+            PrevReadBuf = comReadBuf
             If UserIntChk() Then
                 ReceiveSync = False
                 Exit Function
