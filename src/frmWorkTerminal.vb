@@ -443,7 +443,7 @@ Public Class frmWorkTerminal
                     ' 作業CD　1 は処理しない
                     If Convert.ToString(rowTask.Item("作業CD")).Substring(0, 1) = "1" Then Continue For
                     ' データベースの登録： トランザクション追加
-                    Dim _10_TransactionID As Integer = InsertTransactionDB( _
+                    Dim intTransactionID As Integer = InsertTransactionDB( _
                                                                            strWorkNumber, _
                                                                            CType(Row.Item("商品ID"), Integer), _
                                                                            CType(rowTask.Item("作業ID"), Integer), _
@@ -452,7 +452,7 @@ Public Class frmWorkTerminal
                     ' データベースの登録： 入力 -> 完了
                     If rowTask.Item("作業ID") = 1 Then
                         UpdateTransactionDB(CType(Row.Item("数量"), Integer), _
-                                                    _10_TransactionID, _
+                                                    intTransactionID, _
                                                  Convert.ToInt32(strUserID), _
                                                  True)
 
