@@ -210,7 +210,7 @@ ErrSnd:
             Loop
 
             'タイムアウト判定（１秒後の設定）
-            If Now > CDate(TimeoutTime.AddSeconds(1)) Then
+            If Now > TimeoutTime.AddSeconds(1) Then
                 timeout_set_flg = True
             End If
 
@@ -422,7 +422,7 @@ ErrRtn:
             Else
                 ' TimeoutTime is set once on entry, so this is one second since the call began,
                 ' not since the last byte; an empty read after that returns NAK.
-                If Now > CDate(TimeoutTime.AddSeconds(1)) Then
+                If Now > TimeoutTime.AddSeconds(1) Then
                     AckNack = True
                     NakFlg = True
                 End If
