@@ -157,13 +157,13 @@ ErrSnd:
         Dim timeout_set_flg As Boolean
         Dim CntChk As Integer
         Dim index As Integer
-        Dim temp_1() As Byte
+        Dim PrevReadBuf() As Byte
         Dim TimeoutTime As Date
 
         'データ要素数０に充填
         CntChk = 0
 
-        temp_1 = New Byte((rdBufSize) - 1) {}
+        PrevReadBuf = New Byte((rdBufSize) - 1) {}
 
         '   SYNC 受信
         Do
@@ -172,7 +172,7 @@ ErrSnd:
             CntChk = CntChk + 1
 
             '   ユーザ割り込み発生チェック
-            temp_1 = comReadBuf
+            PrevReadBuf = comReadBuf
             If UserIntChk() Then
                 ReceiveSync = False
                 Exit Function
@@ -210,7 +210,7 @@ ErrSnd:
             Loop
 
             'タイムアウト判定（１秒後の設定）
-            If Now > CDate(TimeoutTime.AddSeconds(1)) Then
+            If Now > TimeoutTime.AddSeconds(1) Then
                 timeout_set_flg = True
             End If
 
@@ -422,7 +422,7 @@ ErrRtn:
             Else
                 ' TimeoutTime is set once on entry, so this is one second since the call began,
                 ' not since the last byte; an empty read after that returns NAK.
-                If Now > CDate(TimeoutTime.AddSeconds(1)) Then
+                If Now > TimeoutTime.AddSeconds(1) Then
                     AckNack = True
                     NakFlg = True
                 End If
