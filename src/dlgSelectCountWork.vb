@@ -9,9 +9,9 @@ Public Class dlgSelectCountWork
     Private _SelectIndex As Integer
 
     ''' <summary>
-    ''' i1 is the requested quantity and i2 is the scanned quantity.
+    ''' intRequestCount is the requested quantity and intScanCount is the scanned quantity.
     ''' </summary>
-    Public Sub New(ByVal strGoodsName As String, ByVal strTaskName As String, ByVal i1 As Integer, ByVal i2 As Integer)
+    Public Sub New(ByVal strGoodsName As String, ByVal strTaskName As String, ByVal intRequestCount As Integer, ByVal intScanCount As Integer)
 
         ' この呼び出しはデザイナーで必要です。
         InitializeComponent()
@@ -20,8 +20,8 @@ Public Class dlgSelectCountWork
         lblTaskName.Text = "作業名　" & strTaskName
 
         ' InitializeComponent() 呼び出しの後で初期化を追加します。
-        intCount1 = i1
-        intCount2 = i2
+        intCount1 = intRequestCount
+        intCount2 = intScanCount
     End Sub
 
     Private Sub dlgSelectCountWork_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
