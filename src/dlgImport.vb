@@ -302,7 +302,7 @@ Public Class dlgImport
     End Sub
 
     Private Function GetColumnName() As String()
-        Dim strTableName As String
+        Dim strColumnName As String
         Dim ColumnName(0) As String
         Dim i As Integer = 0
 
@@ -327,39 +327,39 @@ Public Class dlgImport
 
         ' Tableから列名を取得する
         For Each Column As DataColumn In Table.Columns
-            strTableName = Column.ColumnName
+            strColumnName = Column.ColumnName
 
             If (Me.Text.Contains("商品情報") Or Me.Text.Contains("顧客情報")) And _
-                strTableName = "荷主ID" Then
-                strTableName = "荷主CD"
+                strColumnName = "荷主ID" Then
+                strColumnName = "荷主CD"
             End If
             If Me.Text.Contains("棚管理") And _
-                strTableName = "棚ID" Then
-                strTableName = "棚CD"
+                strColumnName = "棚ID" Then
+                strColumnName = "棚CD"
             End If
             If Me.Text.Contains("棚管理") And _
-                strTableName = "商品ID" Then
-                strTableName = "商品名"
+                strColumnName = "商品ID" Then
+                strColumnName = "商品名"
             End If
             If Me.Text.Contains("出庫登録") And _
-                strTableName = "顧客ID" Then
-                strTableName = "顧客CD"
+                strColumnName = "顧客ID" Then
+                strColumnName = "顧客CD"
             End If
 
             If Me.Text.Contains("出庫登録") And _
-                (strTableName = "管理CD" Or _
-                 strTableName = "商品CD" Or _
-                 strTableName = "棚名" Or _
-                 strTableName = "完了") Then
-            ElseIf (Not Me.Text.Contains("ユーザー情報") And strTableName = "ユーザーCD" Or _
-                    strTableName = "登録日時") Then
+                (strColumnName = "管理CD" Or _
+                 strColumnName = "商品CD" Or _
+                 strColumnName = "棚名" Or _
+                 strColumnName = "完了") Then
+            ElseIf (Not Me.Text.Contains("ユーザー情報") And strColumnName = "ユーザーCD" Or _
+                    strColumnName = "登録日時") Then
 
-            ElseIf strTableName.Contains("ID") Or _
-                    strTableName = "順序" Or _
-                    strTableName = "作業日付" Then
+            ElseIf strColumnName.Contains("ID") Or _
+                    strColumnName = "順序" Or _
+                    strColumnName = "作業日付" Then
             Else
                 ReDim Preserve ColumnName(i)
-                ColumnName(i) = strTableName
+                ColumnName(i) = strColumnName
                 i += 1
             End If
         Next
