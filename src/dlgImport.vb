@@ -747,7 +747,7 @@ Public Class dlgImport
     End Sub
 
     Private Sub ImportDatabase(ByRef ErrorTable As DataTable, ByVal strMasterName As String)
-        Dim OverwriteCD As String
+        Dim NewID As String
 
         ' インポート
         ResetpbInfo("インポート中...", xTable.Rows.Count)
@@ -770,22 +770,22 @@ Public Class dlgImport
                         Command.ExecuteNonQuery()
 
                         ' 登録した行のIDを取得する
-                        OverwriteCD = GetIdentity(Connection)
+                        NewID = GetIdentity(Connection)
 
                         ' マスタ用追加のINSERT
                         Call InsertMasterHistoryDB(strMasterName, _
-                                                   OverwriteCD, GetIDfromName("作業", "追加"), "", "")
+                                                   NewID, GetIDfromName("作業", "追加"), "", "")
 
                         If Text.Contains("商品情報") Then
                             ' 作業管理用追加のINSERT
-                            Call InsertManegerTaskDB(OverwriteCD)
+                            Call InsertManegerTaskDB(NewID)
                             Call InsertMasterHistoryDB("作業管理DB", _
-                                                       OverwriteCD, GetIDfromName("作業", "追加"), "", "")
+                                                       NewID, GetIDfromName("作業", "追加"), "", "")
 
                             ' 在庫管理用追加のINSERT
-                            Call InsertManegerInventoryDB(OverwriteCD)
+                            Call InsertManegerInventoryDB(NewID)
                             Call InsertMasterHistoryDB("在庫管理DB", _
-                                                       OverwriteCD, GetIDfromName("作業", "追加"), "", "")
+                                                       NewID, GetIDfromName("作業", "追加"), "", "")
                         End If
 
                         pbInfo.Value += 1
