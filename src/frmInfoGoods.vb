@@ -1044,30 +1044,30 @@ Public Class frmInfoGoods
             Using cmd As OleDbCommand _
                             = conn.CreateCommand
 
-                Dim strSQLCreateTable As String
+                Dim strSQL As String
 
                 ' 更新クエリの作成
-                strSQLCreateTable = "UPDATE 商品マスタ SET "
+                strSQL = "UPDATE 商品マスタ SET "
 
                 ' OleDb binds ? placeholders by position, not by name, so each AddWithValue must
                 ' follow the same order as the text it builds.
-                strSQLCreateTable &= "管理CD = ?, "
+                strSQL &= "管理CD = ?, "
                 cmd.Parameters.AddWithValue( _
                     "管理CD", GetParameterValue(dgr(0).Item("管理CD")))
 
-                strSQLCreateTable &= "商品CD = ?, "
+                strSQL &= "商品CD = ?, "
                 cmd.Parameters.AddWithValue( _
                     "商品CD", GetParameterValue(dgr(0).Item("商品CD")))
 
-                strSQLCreateTable &= "商品名 = ?, "
+                strSQL &= "商品名 = ?, "
                 cmd.Parameters.AddWithValue( _
                     "商品名", GetParameterValue(dgr(0).Item("商品名")))
 
-                strSQLCreateTable &= "重量 = ?, "
+                strSQL &= "重量 = ?, "
                 cmd.Parameters.AddWithValue( _
                     "重量", GetParameterValue(dgr(0).Item("重量")))
 
-                strSQLCreateTable &= "才数 = ?, "
+                strSQL &= "才数 = ?, "
                 cmd.Parameters.AddWithValue( _
                     "才数", GetParameterValue(dgr(0).Item("才数")))
 
@@ -1079,21 +1079,21 @@ Public Class frmInfoGoods
                     ownerID = Convert.ToInt32(ownerID)
                 End If
 
-                strSQLCreateTable &= "荷主ID = ?, "
+                strSQL &= "荷主ID = ?, "
                 cmd.Parameters.AddWithValue("荷主ID", ownerID)
 
                 ' 登録日時を自動送信
-                strSQLCreateTable &= "登録日時 = ?, "
+                strSQL &= "登録日時 = ?, "
                 cmd.Parameters.AddWithValue( _
                     "登録日時", GetParameterValue(dgr(0).Item("登録日時")))
 
                 ' ユーザーIDを自動送信
-                strSQLCreateTable &= "ユーザーID = ?"
+                strSQL &= "ユーザーID = ?"
                 cmd.Parameters.AddWithValue( _
                     "ユーザーID", GetParameterValue(dgr(0).Item("ユーザーID")))
 
                 ' The WHERE parameter is added last because its ? comes last in the statement.
-                strSQLCreateTable &= " WHERE 商品ID = ?"
+                strSQL &= " WHERE 商品ID = ?"
                 cmd.Parameters.AddWithValue( _
                     "商品ID", GetParameterValue(dgr(0).Item("商品ID")))
 
@@ -1101,7 +1101,7 @@ Public Class frmInfoGoods
                 conn.Open()
 
                 ' 更新クエリの設定
-                cmd.CommandText = strSQLCreateTable
+                cmd.CommandText = strSQL
 
                 ' クエリの実行
                 cmd.ExecuteNonQuery()
