@@ -179,13 +179,13 @@ Public Class frmInfoShelf
             If CheckEditShelfCD() OrElse CheckEditShelfName() Then Exit Sub
 
             Dim DtTable As DataTable = dgvView.DataSource
-            Dim drArr As DataRow = DtTable.NewRow
-            drArr("棚CD") = SetTableValue(txtEditShelfCD.Text)
-            drArr("棚名") = SetTableValue(txtEditShelfName.Text)
-            drArr("登録日時") = Now.ToString("yyyy/MM/dd HH:mm:ss")
-            drArr("ユーザーID") = strUserID
-            drArr("ユーザーCD") = GetCDfromID("ユーザー", strUserID)
-            DtTable.Rows.Add(drArr)
+            Dim dr As DataRow = DtTable.NewRow
+            dr("棚CD") = SetTableValue(txtEditShelfCD.Text)
+            dr("棚名") = SetTableValue(txtEditShelfName.Text)
+            dr("登録日時") = Now.ToString("yyyy/MM/dd HH:mm:ss")
+            dr("ユーザーID") = strUserID
+            dr("ユーザーCD") = GetCDfromID("ユーザー", strUserID)
+            DtTable.Rows.Add(dr)
 
             '更新処理開始
             ResettspbInfo(ssStatus, "更新中...", 2)
@@ -194,11 +194,11 @@ Public Class frmInfoShelf
             InsertDatabase()
 
             tspbInfo.Value += 1
-            InsertMasterHistoryDB("棚マスタ", drArr("棚ID"), GetIDfromName("作業", "追加"), "", "")
+            InsertMasterHistoryDB("棚マスタ", dr("棚ID"), GetIDfromName("作業", "追加"), "", "")
 
             For Each dgvRow As DataGridViewRow In dgvView.Rows
                 ' 棚ID is only known after InsertDatabase, so this search must follow it.
-                If dgvRow.Cells("棚ID").Value <> drArr("棚ID") Then
+                If dgvRow.Cells("棚ID").Value <> dr("棚ID") Then
                     Continue For
                 Else
                     dgvView.CurrentCell = dgvRow.Cells("棚CD")
@@ -394,14 +394,14 @@ Public Class frmInfoShelf
         Dim DtTable As DataTable = dgvView.DataSource
         ' This assumes the row just added by btnNew_Click is the last row in the table, so nothing
         ' may add rows in between.
-        Dim drArr As DataRow = DtTable.Rows(DtTable.Rows.Count - 1)
+        Dim dr As DataRow = DtTable.Rows(DtTable.Rows.Count - 1)
 
         Using con As New OleDbConnection(Provider)
             Using com As OleDbCommand = con.CreateCommand
 
                 'INSERT SQL文の生成
                 Dim strColumn() As String = {"棚CD", "棚名", "登録日時", "ユーザーID"}
-                Dim objValue() As Object = {drArr("棚CD"), drArr("棚名"), drArr("登録日時"), drArr("ユーザーID")}
+                Dim objValue() As Object = {dr("棚CD"), dr("棚名"), dr("登録日時"), dr("ユーザーID")}
                 Dim strValueType() As Type = {GetType(String), GetType(String), GetType(Date), GetType(Integer)}
 
                 com.CommandText = "INSERT INTO 棚マスタ (" & String.Join(", ", strColumn) & ") VALUES (?, ?, ?, ?)"
@@ -413,7 +413,7 @@ Public Class frmInfoShelf
                 com.ExecuteNonQuery()
                 ' The new 棚ID is read on the same open connection before it closes; btnNew_Click
                 ' uses it for the history entry and to find the new grid row.
-                drArr("棚ID") = GetIdentity(con)
+                dr("棚ID") = GetIdentity(con)
                 con.Close()
             End Using
 
