@@ -402,7 +402,6 @@ Public Class frmInfoShelf
                 'INSERT SQL文の生成
                 Dim strColumn() As String = {"棚CD", "棚名", "登録日時", "ユーザーID"}
                 Dim objValue() As Object = {dr("棚CD"), dr("棚名"), dr("登録日時"), dr("ユーザーID")}
-                Dim strValueType() As Type = {GetType(String), GetType(String), GetType(Date), GetType(Integer)}
 
                 com.CommandText = "INSERT INTO 棚マスタ (" & String.Join(", ", strColumn) & ") VALUES (?, ?, ?, ?)"
                 For i As Integer = 0 To strColumn.Length - 1
