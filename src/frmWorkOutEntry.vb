@@ -19,13 +19,13 @@ Public Class frmWorkOutEntry
     Private Sub frmWorkOutEntry_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' The frmMain passed to the constructor stays hidden while this screen is open.
         Me.frm.Hide()
-        Me.Text = My.Application.Info.ProductName & " - 出庫登録"  '3.3
+        Me.Text = My.Application.Info.ProductName & " - 出庫登録"
         Me.MinimumSize = New Size(700, 600)
 
         ' SetdgvView creates the DataTable read below, so it must run first.
         Call SetdgvView()
 
-        Call SetComboboxBinding(Me.cbEditGoodsCD, "商品", True)   '3.0
+        Call SetComboboxBinding(Me.cbEditGoodsCD, "商品", True)
         Call SetComboboxBinding(Me.cbEditGoodsName, "商品", False)
         Call SetComboboxBinding(Me.cbCustomerName, "顧客", False)
 
@@ -39,7 +39,7 @@ Public Class frmWorkOutEntry
             Call ResettspbInfo(Me.ssStatus, "更新中...", DefaultTable.Rows.Count)
             For Each Rw In DefaultTable.Rows
                 'ステータスバーの更新
-                Me.tspbInfo.Value += 1  '3.3
+                Me.tspbInfo.Value += 1
 
                 NewRow = Datas.NewRow
                 NewRow.Item("出庫履歴ID") = Rw.Item("出庫履歴ID")
@@ -119,7 +119,6 @@ Public Class frmWorkOutEntry
         Dim strExpression As String
         Dim Table As DataTable
 
-        '3.2
         If cbCustomerName.DataSource Is Nothing Then
             ' Events raised before the list has a DataSource are ignored.
             Exit Sub
@@ -131,7 +130,7 @@ Public Class frmWorkOutEntry
         If cbCustomerName.SelectedValue Is Nothing Then Exit Sub
 
         '出庫依頼顧客CD
-        Me.txtCustomerCD.Text = GetCDfromID("顧客", CStr(cbCustomerName.SelectedValue))  '2.5
+        Me.txtCustomerCD.Text = GetCDfromID("顧客", CStr(cbCustomerName.SelectedValue))
 
         '編集部分の設定
         strExpression = "荷主ID = " & GetOwnerID(CInt(cbCustomerName.SelectedValue))
@@ -201,17 +200,16 @@ Public Class frmWorkOutEntry
         ' Rows are found by 出庫履歴ID through Table.Select, which ignores the grid filter. Rows(0)
         ' assumes exactly one match.
         Rows = Table.Select("出庫履歴ID = " & Convert.ToString(Me.dgvView.CurrentRow.Cells("出庫履歴ID").Value))
-        Rows(0).Item("商品ID") = SetTableValue(cbEditGoodsCD.SelectedValue) '2.6
+        Rows(0).Item("商品ID") = SetTableValue(cbEditGoodsCD.SelectedValue)
         Rows(0).Item("管理CD") = GetManegerCD(CStr(Rows(0).Item("商品ID")))
         Rows(0).Item("商品CD") = SetTableValue(cbEditGoodsCD.Text)
         Rows(0).Item("商品名") = SetTableValue(cbEditGoodsName.Text)
-        '2.0
         Rows(0).Item("棚ID") = SetTableValue(GetShelfID(CInt(Rows(0).Item("商品ID"))))
         Rows(0).Item("棚名") = GetNamefromID("棚", Convert.ToString(Rows(0).Item("棚ID"))) & GetShelfNumber(Convert.ToString(Rows(0).Item("商品CD")))
 
         'ステータスバーの更新
         Call ResettspbInfo(Me.ssStatus, "更新中...", 1)
-        Me.tspbInfo.Value += 1  '3.3
+        Me.tspbInfo.Value += 1
 
         Call UpdateDatabase()
         Call ResettspbInfo(Me.ssStatus, "", 1)
@@ -248,7 +246,7 @@ Public Class frmWorkOutEntry
 
         'ステータスバーの更新
         Call ResettspbInfo(Me.ssStatus, "更新中...", 1)
-        Me.tspbInfo.Value += 1  '3.3
+        Me.tspbInfo.Value += 1
         Call UpdateDatabase()
         Call ResettspbInfo(Me.ssStatus, "", 1)
     End Sub
@@ -281,13 +279,12 @@ Public Class frmWorkOutEntry
             NewRow = Table.NewRow
 
             NewRow.Item("顧客ID") = SetTableValue(Me.cbCustomerName.SelectedValue)
-            NewRow.Item("商品ID") = SetTableValue(Me.cbEditGoodsCD.SelectedValue)    '2.6
+            NewRow.Item("商品ID") = SetTableValue(Me.cbEditGoodsCD.SelectedValue)
             NewRow.Item("管理CD") = GetManegerCD(CStr(NewRow.Item("商品ID")))
             NewRow.Item("商品CD") = SetTableValue(Me.cbEditGoodsCD.Text)
             NewRow.Item("商品名") = SetTableValue(Me.cbEditGoodsName.Text)
             NewRow.Item("数量") = SetTableValue(Me.txtEditCount.Text)
 
-            '2.0
             NewRow.Item("棚ID") = SetTableValue(GetShelfID(CInt(NewRow.Item("商品ID"))))
             NewRow.Item("棚名") = GetNamefromID("棚", Convert.ToString(NewRow.Item("棚ID"))) & GetShelfNumber(Convert.ToString(NewRow.Item("商品CD")))
 
@@ -296,7 +293,7 @@ Public Class frmWorkOutEntry
 
             'ステータスバーの更新
             Call ResettspbInfo(Me.ssStatus, "更新中...", 1)
-            Me.tspbInfo.Value += 1  '3.3
+            Me.tspbInfo.Value += 1
             ' The search below matches on NewRow's 出庫履歴ID, which this method never sets itself.
             Call InsertOutEntryHistoryDB(NewRow)
 
@@ -337,7 +334,7 @@ Public Class frmWorkOutEntry
 
     ''' <summary>すべて削除ボタン - クリック</summary>
     Private Sub btnAllDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAllDelete.Click
-        Dim Table As DataTable  '3.2
+        Dim Table As DataTable
         Dim Rows() As DataRow
         Dim Row As DataRow
 
@@ -357,7 +354,6 @@ Public Class frmWorkOutEntry
         ' Select returns a separate array, so rows can be removed while looping over it. The grid
         ' filter does not apply here.
         Rows = Table.Select("顧客ID = " & Convert.ToString(Me.cbCustomerName.SelectedValue))
-        '3.2
         For Each Row In Rows
             Table.Rows.Remove(Row)
         Next
@@ -366,7 +362,6 @@ Public Class frmWorkOutEntry
     ''' <summary>インポート ボタン - クリック</summary>
     Private Sub btnImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImport.Click
         Dim dlg As dlgImport
-        '3.5
         dlg = New dlgImport(DirectCast(Me, Form), DirectCast(Me.dgvView.DataSource, DataTable))
 
         dlg.ShowDialog(Me)
@@ -418,9 +413,8 @@ Public Class frmWorkOutEntry
         ' This walks Table.Rows, not the filtered view, so rows for every customer are registered,
         ' not only those on screen.
         For Each Row In Table.Rows
-            Me.tspbInfo.Value += 1  '3.4
+            Me.tspbInfo.Value += 1
 
-            '2.7
             If Not CheckInventoryCount(CInt(Row.Item("商品ID")), CInt(Row.Item("数量"))) Then
                 MessageBox.Show("顧客 " & _
                                         GetNamefromID("顧客", Convert.ToString(Row.Item("顧客ID"))) & _
@@ -599,7 +593,7 @@ Public Class frmWorkOutEntry
             Using (Command)
 
                 DtNow = Now()
-                strNow = DtNow.ToString("yyyy/MM/dd HH:mm:ss")  '2.5
+                strNow = DtNow.ToString("yyyy/MM/dd HH:mm:ss")
                 strSql = "UPDATE 出庫履歴DB SET "
                 strSql += "商品ID = " & _
                             GetDataString(GetstrValue(Row(0).Item("商品ID")), Table.Columns("商品ID").DataType) & _
@@ -608,8 +602,8 @@ Public Class frmWorkOutEntry
                 Command.Parameters.AddWithValue("@数量", Row(0).Item("数量"))
                 ' The # delimiters mark a date literal in the Jet/ACE SQL this string is written
                 ' for.
-                strSql += "登録日時 = #" & strNow & "#, "   '2.5
-                strSql += "ユーザーID = " & strUserID       '3.0
+                strSql += "登録日時 = #" & strNow & "#, "
+                strSql += "ユーザーID = " & strUserID
                 strSql += " WHERE 出庫履歴ID = " & _
                             GetDataString(GetstrValue(Row(0).Item("出庫履歴ID")), Table.Columns("出庫履歴ID").DataType)
 
@@ -632,7 +626,7 @@ Public Class frmWorkOutEntry
             Command = Connection.CreateCommand
             Using (Command)
 
-                strNow = Now.ToString("yyyy/MM/dd HH:mm:ss")    '2.5
+                strNow = Now.ToString("yyyy/MM/dd HH:mm:ss")
 
                 Connection.Open()
                 Command.CommandText = "UPDATE 出庫履歴DB SET 完了 = True, 登録日時 = #" & _
@@ -668,7 +662,7 @@ Public Class frmWorkOutEntry
     End Function
 #End Region
 
-#Region " 2.7 "
+#Region " 在庫数チェック "
     Private Function CheckInventoryCount(ByVal intGoodsID As Integer, ByVal intCount As Integer) As Boolean
         Dim Table As DataTable
         Dim Connection As OleDbConnection
