@@ -147,10 +147,10 @@ Public Class frmWorkOutEntry
     End Sub
 
     Private Sub txtEdit_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtEditCount.Enter
-        Dim cb As TextBox
+        Dim txtEdit As TextBox
 
-        cb = DirectCast(sender, TextBox)
-        cb.Select(0, cb.Text.Length)
+        txtEdit = DirectCast(sender, TextBox)
+        txtEdit.Select(0, txtEdit.Text.Length)
     End Sub
 
     Private Sub cbEditGoodsCD_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbEditGoodsCD.SelectedValueChanged
@@ -401,7 +401,7 @@ Public Class frmWorkOutEntry
         If Me.dgvView.Rows.Count = 0 Then Exit Sub  'クリックチェック用に残すように変更
 
         Dim Table As DataTable
-        Dim Mngr As DataTable
+        Dim TaskTable As DataTable
         Dim Row, Rw As DataRow
         Dim strWorkNo As String
         Dim i As Integer
@@ -432,8 +432,8 @@ Public Class frmWorkOutEntry
             ' One work number is taken per row and shared by every transaction inserted for it.
             strWorkNo = GetWorkNo()
 
-            Mngr = GetManegerTaskDB(Convert.ToString(Row.Item("商品ID")))
-            For Each Rw In Mngr.Rows
+            TaskTable = GetManegerTaskDB(Convert.ToString(Row.Item("商品ID")))
+            For Each Rw In TaskTable.Rows
                 '入庫作業は出庫後に行わないと在庫数が合わなくなるため除外
                 If Convert.ToString(Rw.Item("作業CD")).Substring(0, 1) = "0" Then Continue For
 
