@@ -118,7 +118,7 @@ Public Class frmWorkTakeCase
 
     Private Sub btnTakeCase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTakeCase.Click
         Dim strMessage, strGoodsName, strWorkNo As String
-        Dim int As Integer
+        Dim intID As Integer
 
         Dim datBuff() As DataRow
         Dim dtBuff As DataTable
@@ -184,9 +184,9 @@ Public Class frmWorkTakeCase
         strWorkNo = GetWorkNo()
 
         ' The case is logged as -1, and each component as +数量.
-        int = InsertTransactionDB(strWorkNo, datBuff(0)("商品ID"), GetIDfromName("作業", "ケース解体"), -1)
+        intID = InsertTransactionDB(strWorkNo, datBuff(0)("商品ID"), GetIDfromName("作業", "ケース解体"), -1)
 
-        UpdateTransactionDB(-1, int, strUserID, True)
+        UpdateTransactionDB(-1, intID, strUserID, True)
 
 
         dtBuff = CType(Me.dgvView2.DataSource, DataTable)
@@ -207,10 +207,10 @@ Public Class frmWorkTakeCase
 
             UpdateDatabase(datBuff(0)("対象商品ID"), datBuff(0)("在庫数"))
 
-            int = InsertTransactionDB(strWorkNo, datBuff(0)("対象商品ID"), GetIDfromName("作業", "ケース解体"), drBuff.Cells("数量").Value)
+            intID = InsertTransactionDB(strWorkNo, datBuff(0)("対象商品ID"), GetIDfromName("作業", "ケース解体"), drBuff.Cells("数量").Value)
 
 
-            UpdateTransactionDB(drBuff.Cells("数量").Value, int, strUserID, True)
+            UpdateTransactionDB(drBuff.Cells("数量").Value, intID, strUserID, True)
 
         Next
 
@@ -222,7 +222,7 @@ Public Class frmWorkTakeCase
 
     Private Sub btnMakeCase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMakeCase.Click
         Dim strMessage, strGoodsName, strWorkNo As String
-        Dim int As Integer
+        Dim intID As Integer
 
         Dim datBuff() As DataRow
         Dim dtBuff As DataTable
@@ -284,9 +284,9 @@ Public Class frmWorkTakeCase
 
         strWorkNo = GetWorkNo()
 
-        int = InsertTransactionDB(strWorkNo, datBuff(0)("商品ID"), GetIDfromName("作業", "ケース生成"), 1)
+        intID = InsertTransactionDB(strWorkNo, datBuff(0)("商品ID"), GetIDfromName("作業", "ケース生成"), 1)
 
-        UpdateTransactionDB(1, int, strUserID, True)
+        UpdateTransactionDB(1, intID, strUserID, True)
 
 
         dtBuff = CType(Me.dgvView2.DataSource, DataTable)
@@ -306,10 +306,10 @@ Public Class frmWorkTakeCase
             UpdateDatabase(datBuff(0)("対象商品ID"), datBuff(0)("在庫数"))
 
             ' Components are logged as negative quantities and the case as +1.
-            int = InsertTransactionDB(strWorkNo, datBuff(0)("対象商品ID"), GetIDfromName("作業", "ケース生成"), drBuff.Cells("数量").Value * -1)
+            intID = InsertTransactionDB(strWorkNo, datBuff(0)("対象商品ID"), GetIDfromName("作業", "ケース生成"), drBuff.Cells("数量").Value * -1)
 
 
-            UpdateTransactionDB(drBuff.Cells("数量").Value * -1, int, strUserID, True)
+            UpdateTransactionDB(drBuff.Cells("数量").Value * -1, intID, strUserID, True)
 
         Next
 
@@ -443,7 +443,7 @@ Public Class frmWorkTakeCase
     ''' substring.
     ''' </summary>
     Private Sub SetTableRowFilter1()
-        Dim strMessage As String
+        Dim strFilter As String
         Dim dtBuff As DataTable
 
         If Me.dgvView1.DataSource Is Nothing Then
@@ -452,31 +452,31 @@ Public Class frmWorkTakeCase
 
         dtBuff = CType(Me.dgvView1.DataSource, DataTable)
 
-        ' An owner condition is always present, so strMessage is never empty and each later
+        ' An owner condition is always present, so strFilter is never empty and each later
         ' condition is joined with AND.
-        strMessage = "荷主ID = -1"
+        strFilter = "荷主ID = -1"
 
         If Not Me.cbOwnerName.SelectedValue Is Nothing Then
-            strMessage = "荷主ID = " & Me.cbOwnerName.SelectedValue
+            strFilter = "荷主ID = " & Me.cbOwnerName.SelectedValue
         End If
 
         If Me.txtSearchManegerCD.Text <> "" Then
-            If strMessage <> "" Then strMessage = strMessage & " AND "
+            If strFilter <> "" Then strFilter = strFilter & " AND "
             ' The label text serves as the column name, so the label must match a column of the
             ' case view. EscapeLikeValue makes the text match literally in the filter string.
-            strMessage = strMessage & Me.lblSearchManegerCD.Text & " LIKE '%" & EscapeLikeValue(Me.txtSearchManegerCD.Text) & "%'"
+            strFilter = strFilter & Me.lblSearchManegerCD.Text & " LIKE '%" & EscapeLikeValue(Me.txtSearchManegerCD.Text) & "%'"
         End If
 
         If Me.txtSearchGoodsCD.Text <> "" Then
-            If strMessage <> "" Then strMessage = strMessage & " AND "
-            strMessage = strMessage & Me.lblSearchGoodsCD.Text & " LIKE '%" & EscapeLikeValue(Me.txtSearchGoodsCD.Text) & "%'"
+            If strFilter <> "" Then strFilter = strFilter & " AND "
+            strFilter = strFilter & Me.lblSearchGoodsCD.Text & " LIKE '%" & EscapeLikeValue(Me.txtSearchGoodsCD.Text) & "%'"
         End If
         If Me.txtSearchGoodsName.Text <> "" Then
-            If strMessage <> "" Then strMessage = strMessage & " AND "
-            strMessage = strMessage & Me.lblSearchGoodsName.Text & " LIKE '%" & EscapeLikeValue(Me.txtSearchGoodsName.Text) & "%'"
+            If strFilter <> "" Then strFilter = strFilter & " AND "
+            strFilter = strFilter & Me.lblSearchGoodsName.Text & " LIKE '%" & EscapeLikeValue(Me.txtSearchGoodsName.Text) & "%'"
         End If
 
-        dtBuff.DefaultView.RowFilter = strMessage
+        dtBuff.DefaultView.RowFilter = strFilter
 
     End Sub
 
