@@ -247,7 +247,7 @@ Public Class frmManegerCase
     ''' the inputs. "登録(&amp;E)", which SettpEditNew sets, saves a new row.
     ''' </summary>
     Private Sub btnNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNew.Click
-        Dim dtView1 As DataTable
+        Dim dtView2 As DataTable
         Dim drNew As DataRow
 
         ' 新規作成の場合
@@ -280,8 +280,8 @@ Public Class frmManegerCase
             Exit Sub
         End If
 
-        dtView1 = DirectCast(dgvView2.DataSource, DataTable)
-        drNew = dtView1.NewRow
+        dtView2 = DirectCast(dgvView2.DataSource, DataTable)
+        drNew = dtView2.NewRow
 
         ' The new row belongs to the case product selected in the upper grid and to the selected
         ' shipper.
@@ -298,7 +298,7 @@ Public Class frmManegerCase
 
         ' The row must be added before InsertDatabase runs, because InsertDatabase takes the last
         ' row of the table as the one to insert. Nothing else may be added in between.
-        dtView1.Rows.Add(drNew)
+        dtView2.Rows.Add(drNew)
 
         ResettspbInfo(ssStatus, "更新中...", 2)
         tspbInfo.Value += 1
