@@ -71,7 +71,7 @@ Public Class frmManegerTask
         Me.txtSearchGoodsName.Text = ""
     End Sub
 
-    Private Sub chkSearch_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkEdit_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         If Me.dgvView.DataSource Is Nothing Then Exit Sub
         If Me.dgvView.CurrentRow Is Nothing Then Exit Sub
 
@@ -367,7 +367,7 @@ Public Class frmManegerTask
             chk.Location = New Point(8, intHeight)
             intHeight += 24
             chk.Parent = Me.tpEdit
-            AddHandler chk.Click, AddressOf chkSearch_Click
+            AddHandler chk.Click, AddressOf chkEdit_Click
         Next col
     End Sub
 

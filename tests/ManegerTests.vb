@@ -293,10 +293,10 @@ Public Class ManegerTests
                     Dim chk As CheckBox = TaskBox(f, "検品" & no)
                     Assert.False(chk.Checked)
                     chk.Checked = True
-                    Raise(f, "chkSearch_Click", chk, EventArgs.Empty)
+                    Raise(f, "chkEdit_Click", chk, EventArgs.Empty)
                     Assert.Equal(FiveTasks("検品" & no), Tasks(g))
                     chk.Checked = False
-                    Raise(f, "chkSearch_Click", chk, EventArgs.Empty)
+                    Raise(f, "chkEdit_Click", chk, EventArgs.Empty)
                     Assert.Equal(FourTasks, Tasks(g))
                     Assert.Equal({1, 1}, {History("作業管理DB", g, "変更", "検品" & no, "True"), History("作業管理DB", g, "変更", "検品" & no, "False")})
                 Finally
@@ -338,7 +338,7 @@ Public Class ManegerTests
                     SelectRow(f.dgvView, "商品ID", g)
                     Dim chk As CheckBox = TaskBox(f, "出庫")
                     chk.Checked = False
-                    Assert.Equal({"エラー:出庫 のチェックをはずすことはできません。"}, Answering(Sub() Raise(f, "chkSearch_Click", chk, EventArgs.Empty)))
+                    Assert.Equal({"エラー:出庫 のチェックをはずすことはできません。"}, Answering(Sub() Raise(f, "chkEdit_Click", chk, EventArgs.Empty)))
                     Assert.True(chk.Checked)
                     Assert.Empty(Answering(Sub() Handler(f, "dgvView_ColumnHeaderMouseClick", HeaderClick(f, "入庫"))))
                     Assert.Equal(FourTasks, Tasks(g))
