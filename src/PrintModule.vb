@@ -22,8 +22,8 @@ Module PrintModule
     Public Const TitlePower As Single = 1.2
     Public MaximumPage As Integer
     Public CurrentPage As Integer
-    Public FontTextFontSize As Single
-    Public FontNameFontSize As Single
+    Public TextFontSize As Single
+    Public NameFontSize As Single
     ''' <summary>
     ''' Defaults to True, so any rendering outside Print is treated as preview.
     ''' </summary>
@@ -130,15 +130,15 @@ Module PrintModule
     End Function
     Public Sub SetpdDocument()
         Dim paperkind As Integer = Settings.Instance.PrintKind
-        Dim pss As Drawing.Printing.PaperSize = Nothing
+        Dim psSelected As Drawing.Printing.PaperSize = Nothing
         For Each ps As Drawing.Printing.PaperSize In pdDocument.PrinterSettings.PaperSizes
             If ps.Kind = paperkind Then
-                pss = ps
+                psSelected = ps
                 Exit For
             End If
         Next
         ' If no paper size on the printer matches the saved kind, Nothing is assigned here.
-        pdDocument.DefaultPageSettings.PaperSize = pss
+        pdDocument.DefaultPageSettings.PaperSize = psSelected
         pdDocument.DefaultPageSettings.Landscape = Settings.Instance.PrintLandscape
         pdDocument.DefaultPageSettings.Margins = New System.Drawing.Printing.Margins(Settings.Instance.PrintLeftMargin, Settings.Instance.PrintRightMargin, Settings.Instance.PrintTopMargin, Settings.Instance.PrintBottomMargin)
         ' Call this only once. Every call adds another PrintPage handler, and each handler draws
@@ -185,7 +185,7 @@ Module PrintModule
         Dim z As Single = e.MarginBounds.Top
         Dim rng As Single = e.MarginBounds.Bottom
         Dim Blank As String = StrDup(10, " ")
-        Dim Z1 As String
+        Dim strText As String
         Dim RectF As RectangleF
         Dim StrF As Drawing.StringFormat
         Dim TotalWidth As Integer = NoCellWidth
@@ -217,34 +217,34 @@ Module PrintModule
             Next
             StrF = New Drawing.StringFormat()
             If True Then '---ページ数など...
-                Z1 = CType(dgvPrint.Parent, Form).Text
+                strText = CType(dgvPrint.Parent, Form).Text
                 If dgvPrint.SubTitle <> "" Then
-                    Z1 &= " (" & dgvPrint.SubTitle & ")"
+                    strText &= " (" & dgvPrint.SubTitle & ")"
                 End If
                 StrF.Alignment = Drawing.StringAlignment.Near
                 StrF.LineAlignment = Drawing.StringAlignment.Center
                 RectF = New RectangleF(x, z, e.MarginBounds.Width, Rowsize)
 
-                e.Graphics.DrawString(Z1, GetFont(e, Z1, nowfont, RectF), Brushes.Black, RectF, StrF)
+                e.Graphics.DrawString(strText, GetFont(e, strText, nowfont, RectF), Brushes.Black, RectF, StrF)
                 StrF.Alignment = Drawing.StringAlignment.Far
-                Z1 = CurrentPage.ToString & " / " & MaximumPage.ToString & " ページ"
-                e.Graphics.DrawString(Z1, GetFont(e, Z1, nowfont, RectF), Brushes.Black, RectF, StrF)
+                strText = CurrentPage.ToString & " / " & MaximumPage.ToString & " ページ"
+                e.Graphics.DrawString(strText, GetFont(e, strText, nowfont, RectF), Brushes.Black, RectF, StrF)
             End If
             ' From here on, TotalWidth holds the x offset in page units where the next column
             ' starts.
             TotalWidth = NoCellWidth * Colsize
-            Z1 = "No."
+            strText = "No."
             StrF.Alignment = Drawing.StringAlignment.Far
             StrF.LineAlignment = Drawing.StringAlignment.Center
             RectF = New RectangleF(x, z + (1 * Rowsize), TotalWidth, Rowsize)
-            e.Graphics.DrawString(Z1, GetFont(e, Z1, nowfont, RectF), Brushes.Black, RectF, StrF)
+            e.Graphics.DrawString(strText, GetFont(e, strText, nowfont, RectF), Brushes.Black, RectF, StrF)
             For NumRow As Integer = 0 To MaxY - 1
                 ' Row numbers are 1-based and fill every line on the page, including lines after
                 ' the last data row.
                 Dim rownum As Integer = (CurrentPage - 1) * MaxY + NumRow + 1
-                Z1 = rownum.ToString()
+                strText = rownum.ToString()
                 RectF = New RectangleF(x, z + ((1 + NumRow + 1) * Rowsize), TotalWidth, Rowsize)
-                e.Graphics.DrawString(Z1, GetFont(e, Z1, nowfont, RectF), Brushes.Black, RectF, StrF)
+                e.Graphics.DrawString(strText, GetFont(e, strText, nowfont, RectF), Brushes.Black, RectF, StrF)
             Next
             '--ここから各セルについて処理----
             For n As Integer = 0 To dgvPrint.Columns.Count - 1
@@ -260,9 +260,9 @@ Module PrintModule
                 Else
                     StrF.Alignment = Drawing.StringAlignment.Far
                 End If
-                Z1 = Convert.ToString(col.HeaderText)
+                strText = Convert.ToString(col.HeaderText)
                 RectF = New RectangleF(x + TotalWidth, z + (1 * Rowsize), Colsize * col.Width, Rowsize)
-                e.Graphics.DrawString(Z1, GetFont(e, Z1, nowfont, RectF), Brushes.Black, RectF, StrF)
+                e.Graphics.DrawString(strText, GetFont(e, strText, nowfont, RectF), Brushes.Black, RectF, StrF)
                 If col.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft Then
                     StrF.Alignment = Drawing.StringAlignment.Near
                 ElseIf col.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter Then
@@ -273,19 +273,19 @@ Module PrintModule
                 For i As Integer = 0 To MaxY - 1
                     Dim rownum As Integer = (CurrentPage - 1) * MaxY + i
                     If rownum >= dgvPrint.Rows.Count Then Exit For
-                    Z1 = Convert.ToString(dgvPrint.Rows.Item(rownum).Cells(col.Index).FormattedValue)
+                    strText = Convert.ToString(dgvPrint.Rows.Item(rownum).Cells(col.Index).FormattedValue)
                     ' In these columns, the formatted values "True" and "False" print as a filled
                     ' or empty box.
-                    If (col.Name = "作業" Or col.Name.Contains("完了")) And Z1 = "True" Then
-                        Z1 = "■"
-                    ElseIf (col.Name = "作業" Or col.Name.Contains("完了")) And Z1 = "False" Then
-                        Z1 = "□"
+                    If (col.Name = "作業" Or col.Name.Contains("完了")) And strText = "True" Then
+                        strText = "■"
+                    ElseIf (col.Name = "作業" Or col.Name.Contains("完了")) And strText = "False" Then
+                        strText = "□"
                     End If
-                    If Z1 = "" Then
+                    If strText = "" Then
                         Continue For
                     End If
                     RectF = New RectangleF(x + TotalWidth, z + ((1 + i + 1) * Rowsize), Colsize * col.Width, Rowsize)
-                    e.Graphics.DrawString(Z1, GetFont(e, Z1, nowfont, RectF), Brushes.Black, RectF, StrF)
+                    e.Graphics.DrawString(strText, GetFont(e, strText, nowfont, RectF), Brushes.Black, RectF, StrF)
                 Next
                 TotalWidth += (col.Width * Colsize)
             Next
@@ -378,7 +378,7 @@ Module PrintModule
         CurrentPage = 1
         If printer.ShowDialog() = DialogResult.OK Then
             PreviewFlag = False
-            FontTextFontSize = 0
+            TextFontSize = 0
             MarginAsked = False
             If printer.PrinterSettings.PrintRange = Printing.PrintRange.AllPages Then
                 CurrentPage = 1
