@@ -260,7 +260,7 @@ Module PrintModule
                 Else
                     StrF.Alignment = Drawing.StringAlignment.Far
                 End If
-                strText = Convert.ToString(col.HeaderText)
+                strText = col.HeaderText
                 RectF = New RectangleF(x + TotalWidth, z + (1 * Rowsize), Colsize * col.Width, Rowsize)
                 e.Graphics.DrawString(strText, GetFont(e, strText, nowfont, RectF), Brushes.Black, RectF, StrF)
                 If col.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft Then

@@ -122,7 +122,7 @@ Public Class frmHistoryTask
             Me.dgvView.DataSource = dt
 
             For i As Integer = 0 To Me.dgvView.Columns.Count - 1
-                SetdgvViewColumn(CType(dgvView.Columns(i), DataGridViewColumn))
+                SetdgvViewColumn(dgvView.Columns(i))
                 ' Only a visible cell can become the current cell, so the first visible column of
                 ' row 0 is chosen; the row count check skips an empty result.
                 If Me.dgvView.Rows.Count <> 0 AndAlso _

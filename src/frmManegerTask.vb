@@ -132,7 +132,7 @@ Public Class frmManegerTask
         ' The owner name is printed as the subtitle. dgvPrint is shared module state, so it must
         ' be set before every preview or print.
         Me.dgvView.SubTitle = Me.cbOwnerName.Text
-        PrintModule.dgvPrint = CType(Me.dgvView, DataGridViewEX)
+        PrintModule.dgvPrint = Me.dgvView
 
         Using dlg As New dlgPreview
             If PrintModule.CheckPrinter() = False Then Exit Sub
@@ -142,7 +142,7 @@ Public Class frmManegerTask
 
     Private Sub btnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
         Me.dgvView.SubTitle = Me.cbOwnerName.Text
-        PrintModule.dgvPrint = CType(Me.dgvView, DataGridViewEX)
+        PrintModule.dgvPrint = Me.dgvView
 
         PrintModule.Print()
     End Sub

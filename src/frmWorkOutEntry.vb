@@ -362,7 +362,7 @@ Public Class frmWorkOutEntry
     ''' <summary>インポート ボタン - クリック</summary>
     Private Sub btnImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImport.Click
         Dim dlg As dlgImport
-        dlg = New dlgImport(DirectCast(Me, Form), DirectCast(Me.dgvView.DataSource, DataTable))
+        dlg = New dlgImport(Me, DirectCast(Me.dgvView.DataSource, DataTable))
 
         dlg.ShowDialog(Me)
 
