@@ -56,7 +56,7 @@ Public Class frmManegerCase
         cbOwnerName.SelectedValue = CInt(strRsl(0))
     End Sub
     Private Sub cbOwnerName_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbOwnerName.SelectedValueChanged
-        If CBool(cbOwnerName.DataSource Is Nothing) = True Then
+        If (cbOwnerName.DataSource Is Nothing) = True Then
             ' 処理を終了する
             Exit Sub
         End If
@@ -65,7 +65,7 @@ Public Class frmManegerCase
         SetTableRowFilter1()
 
         ' 選択された値がない場合
-        If CBool(cbOwnerName.SelectedValue Is Nothing) = True Then
+        If (cbOwnerName.SelectedValue Is Nothing) = True Then
             Exit Sub
         End If
 
@@ -424,17 +424,17 @@ Public Class frmManegerCase
     '	機能		:dgvView1_CurrentCellChangedイベントハンドラ
     '**********************************************************************************
     Private Sub dgvView1_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgvView1.CurrentCellChanged
-        If CBool(cbOwnerName.DataSource Is Nothing) = True Then
+        If (cbOwnerName.DataSource Is Nothing) = True Then
             ' 処理を終了する
             Exit Sub
         End If
-        If CBool(dgvView1.DataSource Is Nothing) = True Then
+        If (dgvView1.DataSource Is Nothing) = True Then
             Exit Sub
         End If
-        If CBool(dgvView1.CurrentRow Is Nothing) = True Then
+        If (dgvView1.CurrentRow Is Nothing) = True Then
             Exit Sub
         End If
-        If CBool(dgvView2.DataSource Is Nothing) = True Then
+        If (dgvView2.DataSource Is Nothing) = True Then
             Exit Sub
         End If
 
@@ -454,14 +454,14 @@ Public Class frmManegerCase
     '	2010/07/08	荷主の有無に関わらず更新するように変更した
     '**********************************************************************************
     Private Sub dgvView2_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgvView2.CurrentCellChanged
-        If CBool(dgvView2.DataSource Is Nothing) = True Then
+        If (dgvView2.DataSource Is Nothing) = True Then
             Exit Sub
         End If
 
         ' tpEdit を更新
         SettpEditNew()
 
-        If CBool(dgvView2.CurrentRow Is Nothing) = True Then
+        If (dgvView2.CurrentRow Is Nothing) = True Then
             Exit Sub
         End If
 
@@ -605,7 +605,7 @@ Public Class frmManegerCase
         Dim dt As DataTable
         Dim strFilter As String
 
-        If CBool(dgvView1.DataSource Is Nothing) = True Then
+        If (dgvView1.DataSource Is Nothing) = True Then
             ' 処理を終了する
             Exit Sub
         End If
@@ -615,25 +615,25 @@ Public Class frmManegerCase
         ' With no shipper selected the filter is 荷主ID = -1.
         strFilter = "荷主ID = -1"
 
-        If CBool(cbOwnerName.SelectedValue Is Nothing) = False Then
+        If (cbOwnerName.SelectedValue Is Nothing) = False Then
             strFilter = "荷主ID = " & Convert.ToString(cbOwnerName.SelectedValue)
         End If
 
-        If CBool(txtSearchManegerCD1.Text = "") = False Then
+        If (txtSearchManegerCD1.Text = "") = False Then
             ' The label's text is used as the column name, so renaming a label changes which
             ' column is searched.
             strFilter &= " AND " & lblSearchManegerCD1.Text & " LIKE '%" & _
                 EscapeLikeValue(txtSearchManegerCD1.Text) & "%'"
         End If
-        If CBool(txtSearchGoodsCD1.Text = "") = False Then
+        If (txtSearchGoodsCD1.Text = "") = False Then
             ' strFilter always starts with the 荷主ID condition, so this test always passes.
-            If CBool(strFilter = "") = False Then
+            If (strFilter = "") = False Then
                 strFilter &= " AND "
             End If
             strFilter &= lblSearchGoodsCD1.Text & " LIKE '%" & EscapeLikeValue(txtSearchGoodsCD1.Text) & "%'"
         End If
-        If CBool(txtSearchGoodsName1.Text = "") = False Then
-            If CBool(strFilter = "") = False Then
+        If (txtSearchGoodsName1.Text = "") = False Then
+            If (strFilter = "") = False Then
                 strFilter &= " AND "
             End If
             strFilter &= lblSearchGoodsName1.Text & " LIKE '%" & EscapeLikeValue(txtSearchGoodsName1.Text) & "%'"
@@ -645,13 +645,13 @@ Public Class frmManegerCase
         Dim dt As DataTable
         Dim strFilter As String
 
-        If CBool(dgvView2.DataSource Is Nothing) = True Then
+        If (dgvView2.DataSource Is Nothing) = True Then
             Exit Sub
         End If
-        If CBool(dgvView1.DataSource Is Nothing) = True Then
+        If (dgvView1.DataSource Is Nothing) = True Then
             Exit Sub
         End If
-        If CBool(dgvView1.CurrentRow Is Nothing) = True Then
+        If (dgvView1.CurrentRow Is Nothing) = True Then
             Exit Sub
         End If
 
@@ -660,21 +660,21 @@ Public Class frmManegerCase
         strFilter = "荷主ID = " & Convert.ToString(cbOwnerName.SelectedValue) & " AND 商品ID = " & _
             Convert.ToString(dgvView1.CurrentRow.Cells("商品ID").Value)
 
-        If CBool(txtSearchManegerCD2.Text = "") = False Then
-            If CBool(strFilter = "") = False Then
+        If (txtSearchManegerCD2.Text = "") = False Then
+            If (strFilter = "") = False Then
                 strFilter &= " AND "
             End If
             strFilter &= lblSearchManegerCD2.Text & " LIKE '%" & _
                 EscapeLikeValue(txtSearchManegerCD2.Text) & "%'"
         End If
-        If CBool(txtSearchGoodsCD2.Text = "") = False Then
-            If CBool(strFilter = "") = False Then
+        If (txtSearchGoodsCD2.Text = "") = False Then
+            If (strFilter = "") = False Then
                 strFilter &= " AND "
             End If
             strFilter &= lblSearchGoodsCD2.Text & " LIKE '%" & EscapeLikeValue(txtSearchGoodsCD2.Text) & "%'"
         End If
-        If CBool(txtSearchGoodsName2.Text = "") = False Then
-            If CBool(strFilter = "") = False Then
+        If (txtSearchGoodsName2.Text = "") = False Then
+            If (strFilter = "") = False Then
                 strFilter &= " AND "
             End If
             strFilter &= lblSearchGoodsName2.Text & " LIKE '%" & EscapeLikeValue(txtSearchGoodsName2.Text) & "%'"
@@ -685,10 +685,10 @@ Public Class frmManegerCase
     Private Sub SetcbEditGoodsRowFilter()
         Dim dt As DataTable
 
-        If CBool(cbEditGoodsCD.DataSource Is Nothing) = True Then
+        If (cbEditGoodsCD.DataSource Is Nothing) = True Then
             Exit Sub
         End If
-        If CBool(cbEditGoodsName.DataSource Is Nothing) = True Then
+        If (cbEditGoodsName.DataSource Is Nothing) = True Then
             Exit Sub
         End If
 
@@ -717,10 +717,10 @@ Public Class frmManegerCase
         Dim dt As DataTable
         Dim strSQL As String
 
-        If CBool(dgvView2.DataSource Is Nothing) = True Then
+        If (dgvView2.DataSource Is Nothing) = True Then
             Exit Sub
         End If
-        If CBool(dgvView2.CurrentRow Is Nothing) = True Then
+        If (dgvView2.CurrentRow Is Nothing) = True Then
             Exit Sub
         End If
 
