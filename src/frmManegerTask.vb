@@ -71,7 +71,7 @@ Public Class frmManegerTask
         Me.txtSearchGoodsName.Text = ""
     End Sub
 
-    Private Sub chkSearch_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkEdit_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         If Me.dgvView.DataSource Is Nothing Then Exit Sub
         If Me.dgvView.CurrentRow Is Nothing Then Exit Sub
 
@@ -132,7 +132,7 @@ Public Class frmManegerTask
         ' The owner name is printed as the subtitle. dgvPrint is shared module state, so it must
         ' be set before every preview or print.
         Me.dgvView.SubTitle = Me.cbOwnerName.Text
-        PrintModule.dgvPrint = CType(Me.dgvView, DataGridViewEX)
+        PrintModule.dgvPrint = Me.dgvView
 
         Using dlg As New dlgPreview
             If PrintModule.CheckPrinter() = False Then Exit Sub
@@ -142,7 +142,7 @@ Public Class frmManegerTask
 
     Private Sub btnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
         Me.dgvView.SubTitle = Me.cbOwnerName.Text
-        PrintModule.dgvPrint = CType(Me.dgvView, DataGridViewEX)
+        PrintModule.dgvPrint = Me.dgvView
 
         PrintModule.Print()
     End Sub
@@ -367,7 +367,7 @@ Public Class frmManegerTask
             chk.Location = New Point(8, intHeight)
             intHeight += 24
             chk.Parent = Me.tpEdit
-            AddHandler chk.Click, AddressOf chkSearch_Click
+            AddHandler chk.Click, AddressOf chkEdit_Click
         Next col
     End Sub
 
