@@ -23,7 +23,7 @@ Public Class frmHistoryOutEntry
         Me.Dispose()
     End Sub
 
-    Private Sub cbViewSelect_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbFinishCheck.SelectedIndexChanged
+    Private Sub cbFinishCheck_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbFinishCheck.SelectedIndexChanged
         SetTableRowFilter()
     End Sub
 

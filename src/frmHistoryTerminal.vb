@@ -32,7 +32,7 @@ Public Class frmHistoryTerminal
 
 #Region "不動コントロールイベント"
 
-    Private Sub cbViewSelect_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cbFinishCheck.SelectedIndexChanged
+    Private Sub cbFinishCheck_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cbFinishCheck.SelectedIndexChanged
         SetTableRowFilter()
     End Sub
 

@@ -99,7 +99,7 @@ Public Class frmWorkOutEntry
         Me.txtCustomerCD.Select(0, Me.txtCustomerCD.Text.Length)
     End Sub
 
-    Private Sub txtOwnerCD_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtCustomerCD.TextChanged
+    Private Sub txtCustomerCD_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtCustomerCD.TextChanged
         Dim ID() As String
 
         ' When GetIDfromCD returns Nothing, the selection is cleared; otherwise its first ID is
